@@ -1,0 +1,15 @@
+Public Class SyncException
+	Inherits ApplicationException
+
+	''' <summary>
+	''' The message is the localized text keyed by the enum member's name.
+	''' </summary>
+	Public Sub New(ByVal type As SyncExceptionType)
+		MyBase.New(Resource.Item(type.ToString))
+		Try
+
+		Catch
+		End Try
+	End Sub
+
+End Class

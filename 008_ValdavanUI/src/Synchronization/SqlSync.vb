@@ -1,0 +1,411 @@
+Imports Valdavan.UI.Data
+
+Namespace Synchronization
+''' <summary>
+''' Compares the source database with every destination and gathers each difference into Problems.
+''' Validate must complete before SyncProblems or Synchronize give a result.
+''' </summary>
+Public Class SqlSync
+    Implements ISync
+
+    Private Source As SyncSource
+    Private Destinations As SyncDestinationCollection
+    Private Validated As Boolean
+    Private Problems As SyncProblemCollection
+
+    ''' <summary>
+    ''' SourceInfo holds the first table of the source database info. DestinationInfo and CrtDst are
+    ''' replaced for each destination, and CrtObj for each table. ValidateTableError gets only event
+    ''' args, so these fields tell it which destination and object an error belongs to.
+    ''' </summary>
+    Private SourceInfo As DataTable
+    Private DestinationInfo As DataTable
+    Private CrtObj As SyncObject
+    Private CrtDst As SyncDestination
+
+    Public Sub New(ByVal Source As SyncSource, ByVal Destinations As SyncDestinationCollection)
+        Try
+            Validated = False
+            Me.Source = Source
+            Me.Destinations = Destinations
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Problems is returned only once Validate has run over every destination.
+    ''' </summary>
+    Public ReadOnly Property SyncProblems() As SyncProblemCollection
+        Get
+            Try
+                If Validated Then
+                    Return Problems
+                Else
+                    Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
+                End If
+            Catch
+
+            End Try
+        End Get
+    End Property
+
+    Public Function Synchronize() As Boolean Implements ISync.Synchronize
+        Try
+            CheckSynchronize()
+        Catch
+
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns True only when no destination differs from the source. Problems is rebuilt on every
+    ''' call, so results of an earlier run are dropped.
+    ''' </summary>
+    Public Function Validate() As Boolean Implements ISync.Validate
+        Try
+            'checks...
+            CheckValidate()
+
+            'init problems
+            Problems = New SyncProblemCollection
+
+            'get global info for source
+            SourceInfo = Source.Connection.DBHelper.GetDatabaseInfo(Source.Database).Tables(0)
+
+            'run for each destination
+            Dim dst As SyncDestination
+            ' All destinations share one Problems collection, and each problem records its own
+            ' destination.
+            For Each dst In Destinations
+                ' Must be set before ValidateTables, because table errors read CrtDst.
+                CrtDst = dst
+
+                'get global info for destination
+                DestinationInfo = dst.Connection.DBHelper.GetDatabaseInfo(dst.Database).Tables(0)
+
+                ' Each check reads DestinationInfo, so these must follow its refresh for this
+                ' destination.
+                ValidateTables(dst)
+                ValidateViews(dst)
+                ValidateSProcs(dst)
+                ValidateFuncs(dst)
+            Next
+
+            'we are validated
+            Validated = True
+
+            ' Validated is set even when problems were found; the return value alone tells whether
+            ' any were.
+            Return Problems.Count = 0
+        Catch
+
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Only objects of type Table are checked here. A missing table is reported with its full
+    ''' source description. An existing table has its triggers compared first, then its structure.
+    ''' </summary>
+    Friend Sub ValidateTables(ByVal Dest As SyncDestination)
+        Try
+            Dim i As Integer
+            Dim o As SyncObject
+            Dim inf1(), inf2() As DataRow
+            Dim Filter As String
+
+            For i = 0 To Source.SyncObjects.Count - 1
+                o = Source.SyncObjects(i)
+                If o.Type = ObjectType.Table Then
+                    ' Set before ValidateTable so that errors raised through the event are
+                    ' attributed to this table.
+                    CrtObj = o
+
+                    ' xtype 'U' limits the match to user tables, so a view or procedure with the
+                    ' same name is not taken for the table.
+                    Filter = "name='" & o.Name & "' AND xtype='U'"
+
+                    inf1 = SourceInfo.Select(Filter)
+                    inf2 = DestinationInfo.Select(Filter)
+
+                    If inf2.Length > 0 Then
+                        'validate triggers
+                        ValidateTriggers(o, Dest)
+
+                        'validate table
+                        ValidateTable(o.Name, Dest)
+                    Else
+                        ' Args is a SyncTable built from the source, describing the table the
+                        ' destination lacks.
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, CreateTableInfo(o.Name, Me.Source.Connection, SourceInfo)))
+                    End If
+                End If
+            Next
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Triggers are matched by name and text while ignoring case, and by their delete, insert and
+    ''' update flags. The first missing or differing trigger ends the check, so a table gets at most
+    ''' one trigger problem. Triggers found only in the destination are not reported.
+    ''' </summary>
+    Friend Sub ValidateTriggers(ByVal o As SyncObject, ByVal Dest As SyncDestination)
+        Try
+            Dim tname As String
+            tname = o.Name
+
+            Dim sinf() As DataRow
+            Dim dinf() As DataRow
+            Dim filter As String
+            ' ParentName selects the triggers that belong to this table.
+            filter = "ParentName='" & tname & "' AND xtype='TR'"
+            sinf = SourceInfo.Select(filter)
+            dinf = DestinationInfo.Select(filter)
+
+            Dim gasit As Boolean
+            Dim i As Integer
+            Dim strico, strico2 As String
+            Dim drs1, drs2 As DataRow
+
+            For Each drs1 In sinf
+                strico2 = drs1("Name").ToString
+                strico = drs1("Text").ToString
+                gasit = False
+                For i = 0 To dinf.Length - 1
+                    If String.Compare(dinf(i)("Name").ToString, strico2, True) = 0 Then
+                        gasit = True
+                        Exit For
+                    End If
+                Next
+                ' After Exit For, i still points at the matching row, so dinf(i) is that trigger.
+                If gasit Then
+                    drs2 = dinf(i)
+                    ' The empty Then branch means the trigger is identical; only the Else adds a
+                    ' problem.
+                    If String.Compare(strico, drs2("Text").ToString, True) = 0 AndAlso _
+                       Convert.ToInt32(drs1("DeleteTrigger")) = Convert.ToInt32(drs2("DeleteTrigger")) AndAlso _
+                       Convert.ToInt32(drs1("InsertTrigger")) = Convert.ToInt32(drs2("InsertTrigger")) AndAlso _
+                       Convert.ToInt32(drs1("UpdateTrigger")) = Convert.ToInt32(drs2("UpdateTrigger")) Then
+                    Else
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Trigger_Different, strico))
+                        Return
+                    End If
+                Else
+                    Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Trigger_Not_Found, strico))
+                    Return
+                End If
+            Next
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Builds a SyncTable from the SP_HELP result sets plus a copy of additionalInfo added as the
+    ''' last table. The copy is needed because a DataTable can belong to only one DataSet, and the
+    ''' info table already belongs to the set it came from. Quotes in the name are doubled, e.g. a'b
+    ''' becomes 'a''b'.
+    ''' </summary>
+    Friend Function CreateTableInfo(ByVal TableName As String, ByVal connection As ConnectionInfo, ByVal additionalInfo As DataTable) As SyncTable
+        Try
+            Dim Query As String
+            Dim ds As DataSet
+            Query = "EXEC SP_HELP '" & Replace(TableName, "'", "''") & "'"
+            ds = connection.DBHelper.GetQuery(Query)
+
+            'add additional info
+            ds.Tables.Add(additionalInfo.Copy)
+
+            Return New SyncTable(ds)
+        Catch
+
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The source SyncTable validates itself against the destination one, and each difference
+    ''' arrives through ValidationError.
+    ''' </summary>
+    Friend Sub ValidateTable(ByVal TableName As String, ByVal Dest As SyncDestination)
+        Try
+            Dim stbl1, stbl2 As SyncTable
+
+            stbl1 = CreateTableInfo(TableName, Source.Connection, SourceInfo)
+            stbl2 = CreateTableInfo(TableName, Dest.Connection, DestinationInfo)
+
+            ' The handler is attached before Validate so that no error event is missed.
+            AddHandler stbl1.ValidationError, AddressOf ValidateTableError
+
+            stbl1.Validate(stbl2)
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Relies on CrtDst and CrtObj because the args carry neither. They describe the right table
+    ''' only while ValidateTables is on it.
+    ''' </summary>
+    Friend Sub ValidateTableError(ByVal sender As Object, ByVal e As TableValidationErrorArgs)
+        Try
+            Problems.Add(New SyncProblem(CrtDst, CrtObj, e.Type, e))
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Compares view text ignoring case only, so any change in spacing or comments counts as a
+    ''' difference. The source text becomes the args of either problem.
+    ''' </summary>
+    Friend Sub ValidateViews(ByVal Dest As SyncDestination)
+        Try
+            Dim i As Integer
+            Dim o As SyncObject
+            Dim inf1(), inf2() As DataRow
+            Dim strico As String
+            Dim filter As String
+
+            For i = 0 To Source.SyncObjects.Count - 1
+                o = Source.SyncObjects(i)
+                If o.Type = ObjectType.View Then
+                    ' xtype 'V' is a view.
+                    filter = "name='" & o.Name & "' AND xtype='V'"
+
+                    'we get info from source
+                    inf1 = SourceInfo.Select(filter)
+                    strico = inf1(0)("Text").ToString
+
+                    'we get info from destination
+                    inf2 = DestinationInfo.Select(filter)
+
+                    If inf2.Length > 0 Then
+                        If String.Compare(strico, inf2(0)("Text").ToString, True) = 0 Then
+                        Else
+                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, strico))
+                        End If
+                    Else
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, strico))
+                    End If
+                End If
+            Next
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Same comparison as ValidateViews, for stored procedures (xtype 'P').
+    ''' </summary>
+    Friend Sub ValidateSProcs(ByVal Dest As SyncDestination)
+        Try
+            Dim i As Integer
+            Dim o As SyncObject
+            Dim inf1(), inf2() As DataRow
+            Dim strico As String
+            Dim filter As String
+
+            For i = 0 To Source.SyncObjects.Count - 1
+                o = Source.SyncObjects(i)
+                If o.Type = ObjectType.SProc Then
+                    filter = "name='" & o.Name & "' AND xtype='P'"
+
+                    'we get info from source
+                    inf1 = SourceInfo.Select(filter)
+                    strico = inf1(0)("Text").ToString
+
+                    'we get info from destination
+                    inf2 = DestinationInfo.Select(filter)
+
+                    If inf2.Length > 0 Then
+                        If String.Compare(strico, inf2(0)("Text").ToString, True) = 0 Then
+                        Else
+                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, strico))
+                        End If
+                    Else
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, strico))
+                    End If
+                End If
+            Next
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Same comparison as ValidateViews, for xtype 'FN' only, scalar functions. Table-valued
+    ''' functions have other xtype codes and are not matched.
+    ''' </summary>
+    Friend Sub ValidateFuncs(ByVal Dest As SyncDestination)
+        Try
+            Dim i As Integer
+            Dim o As SyncObject
+            Dim inf1(), inf2() As DataRow
+            Dim strico As String
+            Dim filter As String
+
+            For i = 0 To Source.SyncObjects.Count - 1
+                o = Source.SyncObjects(i)
+                If o.Type = ObjectType.Func Then
+                    filter = "name='" & o.Name & "' AND xtype='FN'"
+
+                    'we get info from source
+                    inf1 = SourceInfo.Select(filter)
+                    strico = inf1(0)("Text").ToString
+
+                    'we get info from destination
+                    inf2 = DestinationInfo.Select(filter)
+
+                    If inf2.Length > 0 Then
+                        If String.Compare(strico, inf2(0)("Text").ToString, True) = 0 Then
+                        Else
+                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, strico))
+                        End If
+                    Else
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, strico))
+                    End If
+                End If
+            Next
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Synchronize needs the same preconditions as Validate, plus a completed Validate.
+    ''' </summary>
+    Protected Sub CheckSynchronize()
+        Try
+            CheckValidate()
+
+            If Validated = False Then
+                Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
+            End If
+        Catch
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Requires a source and at least one destination.
+    ''' </summary>
+    Protected Sub CheckValidate()
+        Try
+            If Source Is Nothing Then
+                Throw New SyncException(SyncExceptionType.SourceIsNull)
+            End If
+            If Destinations Is Nothing Then
+                Throw New SyncException(SyncExceptionType.DestinationsIsNull)
+            End If
+            If Destinations.Count = 0 Then
+                Throw New SyncException(SyncExceptionType.DestinationsNotEnough)
+            End If
+        Catch
+
+        End Try
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,38 @@
+Imports Valdavan.UI.Synchronization
+
+''' <summary>
+''' Created by Create for Constraint_Not_Found and Constraint_Different problems. Args must hold
+''' TableValidationErrorArgs.
+''' </summary>
+Public Class TableConstraintToSqlProxy
+	Inherits ProblemToSqlProxy
+
+#Region " Constructor "
+	Friend Sub New(ByVal problem As SyncProblem)
+		MyBase.New(problem)
+		Try
+
+		Catch
+		End Try
+	End Sub
+#End Region
+
+	Public Overrides Function GetSqlString() As String
+		Dim s As String
+		Try
+			Dim tvea As TableValidationErrorArgs = problem.Args
+		Catch
+		End Try
+		Return s
+	End Function
+
+	Public Overrides Function GetTypeString() As String
+		Dim s As String
+		Try
+			s = ""
+		Catch
+		End Try
+		Return s
+	End Function
+
+End Class
