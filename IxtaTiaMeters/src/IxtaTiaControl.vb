@@ -203,7 +203,11 @@ Namespace UI.IxtaTiaMeters
                 End If
             End If
             Dim border As Integer = IxtaTiaPaint.BorderWidth(Me._borderStyle)
-            Me.DrawContent(g, Rectangle.Inflate(area, -border, -border))
+            Dim inner As Rectangle = Rectangle.Inflate(area, -border, -border)
+            Dim clip As Region = g.Clip
+            g.SetClip(inner, Drawing2D.CombineMode.Intersect)
+            Me.DrawContent(g, inner)
+            g.Clip = clip
             IxtaTiaPaint.DrawBorder(g, area, Me._borderStyle, SystemColors.ControlDarkDark)
         End Sub
 

@@ -18,8 +18,8 @@ Public Class MeterDemoTests
     Public Sub EnableButtonTogglesMeterFourAndItsCaption()
         Using form As New MeterDemo.MainForm()
             form.Show()
-            Dim button As Button = CType(form.Controls("enableButton"), Button)
-            Dim meter As IxtaTiaMeterGeneric = CType(form.Controls("IxtaTiaMeterGeneric4"), IxtaTiaMeterGeneric)
+            Dim button As Button = Ui.Find(Of Button)(form, "enableButton")
+            Dim meter As IxtaTiaMeterGeneric = Ui.Find(Of IxtaTiaMeterGeneric)(form, "IxtaTiaMeterGeneric4")
 
             button.PerformClick()
             Assert.False(meter.Enabled)

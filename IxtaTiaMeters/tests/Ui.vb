@@ -28,6 +28,11 @@ Friend Module Ui
         Return readings
     End Function
 
+    ''' <summary>The form's control of that name, wherever it stands on the form.</summary>
+    Public Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
+        Return CType(form.Controls.Find(name, True).Single(), T)
+    End Function
+
     ''' <summary>The control as it is drawn now.</summary>
     Public Function Picture(ByVal control As Control) As Bitmap
         Dim image As New Bitmap(control.Width, control.Height)
