@@ -1,14 +1,5 @@
 Public Class GraphTests
 
-    ''' <summary>A graph whose readings the test gives.</summary>
-    Private Class FedGraph
-        Inherits IxtaTiaGraphGeneric
-
-        Public Sub Feed(ByVal value As Single)
-            Me.OnReading(value)
-        End Sub
-    End Class
-
     Private Shared Function ProcessorGraph() As IxtaTiaGraphGeneric
         Dim graph As New IxtaTiaGraphGeneric()
         graph.CategoryName = "Processor"

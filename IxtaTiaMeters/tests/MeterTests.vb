@@ -1,14 +1,5 @@
 Public Class MeterTests
 
-    ''' <summary>A meter whose readings the test gives.</summary>
-    Private Class FedMeter
-        Inherits IxtaTiaMeterGeneric
-
-        Public Sub Feed(ByVal value As Single)
-            Me.OnReading(value)
-        End Sub
-    End Class
-
     <Fact>
     Public Sub ProgressTextIsTheRoundedValueThenTheFormat()
         Using meter As New FedMeter()
