@@ -87,7 +87,7 @@ Public MustInherit Class ProblemToSqlProxy
 							s = CreateToAlter(problem.Args)
 
 						Case SyncSolutionType.DeleteRecreate
-							s = String.Format("DROP {0} {1};{2}", GetTypeString, problem.SyncObject.Name, CreateToAlter(problem.Args))
+							s = String.Format("DROP {0} {1};{2}", GetTypeString, problem.SyncObject.Name, problem.Args)
 
 					End Select
 				Case Else

@@ -5,7 +5,7 @@ Partial Public Class ValviNoControl
 
     ' Our large dispose, this should dispose all children objects.
     ' Called from Control.Dispose()
-    Protected Overloads Sub Dispose(ByVal disposing As Boolean)
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
 
             If disposing Then

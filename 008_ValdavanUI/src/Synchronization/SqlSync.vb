@@ -50,9 +50,31 @@ Public Class SqlSync
         End Get
     End Property
 
+    ''' <summary>
+    ''' Each problem whose solution is not Skip is turned into SQL by its proxy and run on that
+    ''' problem's destination. True only when every such problem gave SQL that ran (-1 from
+    ''' RunNonQuery, as for a dropped table). Without Validate, Problems is Nothing and nothing runs.
+    ''' </summary>
     Public Function Synchronize() As Boolean Implements ISync.Synchronize
         Try
             CheckSynchronize()
+
+            Dim allRan As Boolean = True
+            Dim p As SyncProblem
+            For Each p In Problems
+                If p.Solution.Type <> SyncSolutionType.Skip Then
+                    Dim proxy As ProblemToSqlProxy = ProblemToSqlProxy.Create(p)
+                    Dim sql As String = Nothing
+                    If Not IsNothing(proxy) Then
+                        sql = proxy.GetSqlString()
+                    End If
+                    If IsNothing(sql) OrElse sql.Length = 0 OrElse _
+                       p.Destination.Connection.DBHelper.RunNonQuery(sql) <> -1 Then
+                        allRan = False
+                    End If
+                End If
+            Next
+            Return allRan
         Catch
 
         End Try
