@@ -33,12 +33,7 @@ namespace Sytazo.Pipe.Http
             where TRequest : JsonRequest
             where TResponse : JsonResponse, new()
         {
-            return Send<TResponse>(request, http =>
-            {
-                http.ContentType = request.ContentType;
-                var body = ToJson(request);
-                using (var stream = http.GetRequestStream()) stream.Write(body, 0, body.Length);
-            }, ReadJson<TResponse>);
+            return Send<TResponse>(request, http => WriteJson(http, request), ReadJson<TResponse>);
         }
 
         public TResponse UploadFile<TRequest, TResponse>(TRequest request)
@@ -67,12 +62,7 @@ namespace Sytazo.Pipe.Http
             where TRequest : DownloadFileRequest
             where TResponse : JsonResponse, new()
         {
-            return Send<TResponse>(request, http =>
-            {
-                http.ContentType = request.ContentType;
-                var body = ToJson(request);
-                using (var stream = http.GetRequestStream()) stream.Write(body, 0, body.Length);
-            }, answer =>
+            return Send<TResponse>(request, http => WriteJson(http, request), answer =>
             {
                 if (IsJson(answer)) return ReadJson<TResponse>(answer);
                 using (var file = File.Create(request.SavePath))
@@ -102,6 +92,13 @@ namespace Sytazo.Pipe.Http
                 System.Diagnostics.Trace.WriteLine("HttpPipe: " + e.Message);
                 return new TResponse();
             }
+        }
+
+        private static void WriteJson(HttpWebRequest http, JsonRequest request)
+        {
+            http.ContentType = request.ContentType;
+            var body = ToJson(request);
+            using (var stream = http.GetRequestStream()) stream.Write(body, 0, body.Length);
         }
 
         private static TResponse ReadJson<TResponse>(HttpWebResponse answer) where TResponse : JsonResponse
