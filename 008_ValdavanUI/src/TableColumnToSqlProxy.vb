@@ -7,8 +7,8 @@ Public Class TableColumnToSqlProxy
 	''' <summary>
 	''' Types listed here get (precision,scale) or (length) appended. Matching is case-insensitive.
 	''' </summary>
-	Private HasPrecision() As String = {"decimal", "numeric"}
-	Private HasLength() As String = {"binary", _
+	Private Shared HasPrecision() As String = {"decimal", "numeric"}
+	Private Shared HasLength() As String = {"binary", _
 		"char", "nchar", "nvarchar", "varbinary", "varchar"}
 
 #Region " Constructor "
@@ -31,7 +31,7 @@ Public Class TableColumnToSqlProxy
 			Dim expected As SyncColumn = tvea.Expected
 			Select Case problem.Type
 				Case SyncProblemType.Column_Not_Found
-					s = String.Format("ALTER TABLE {0} {1}", problem.SyncObject.Name, ColumnCreate(actual, expected))
+					s = String.Format("ALTER TABLE {0} ADD {1}", problem.SyncObject.Name, ColumnCreate(actual, expected))
 
 				Case SyncProblemType.Column_Different
 					s = String.Format("ALTER TABLE {0} {1}", problem.SyncObject.Name, ColumnAlter(actual, expected))
@@ -42,15 +42,16 @@ Public Class TableColumnToSqlProxy
 	End Function
 
 	''' <summary>
-	''' Clauses are appended in a fixed order, each followed by a space. For example "ADD Code
-	''' nvarchar(50) NOT NULL DEFAULT ('x') ".
+	''' Clauses are appended in a fixed order, each followed by a space. For example "Code
+	''' nvarchar(50) NOT NULL DEFAULT ('x') ". A column that is added and a column of a table that
+	''' TableToSqlProxy creates are both written here.
 	''' </summary>
-	Private Function ColumnCreate(ByVal actual As SyncColumn, ByVal expected As SyncColumn) As String
+	Friend Shared Function ColumnCreate(ByVal actual As SyncColumn, ByVal expected As SyncColumn) As String
 		Dim s As String
 		Try
 			Dim sb As New StringBuilder()
 
-			sb.AppendFormat("ADD {0} {1} ", expected.Name, ColumnTypeCreate(actual, expected))
+			sb.AppendFormat("{0} {1} ", expected.Name, ColumnTypeCreate(actual, expected))
 			If Not expected.Nullable Then
 				sb.Append("NOT NULL ")
 			End If
@@ -80,7 +81,7 @@ Public Class TableColumnToSqlProxy
 	''' nvarchar with Length 50 gives nvarchar(50). decimal with Precision 18 and Scale 2 gives
 	''' decimal(18,2). int stays int.
 	''' </summary>
-	Private Function ColumnTypeCreate(ByVal actual As SyncColumn, ByVal expected As SyncColumn) As String
+	Private Shared Function ColumnTypeCreate(ByVal actual As SyncColumn, ByVal expected As SyncColumn) As String
 		Dim s As String
 		Try
 			Dim type As String = expected.Type
@@ -102,7 +103,7 @@ Public Class TableColumnToSqlProxy
 		Return s
 	End Function
 
-	Private Function ShouldWritePrecision(ByVal type As String) As Boolean
+	Private Shared Function ShouldWritePrecision(ByVal type As String) As Boolean
 		Try
 			For Each s As String In HasPrecision
 				If String.Compare(type, s, True) = 0 Then
@@ -114,7 +115,7 @@ Public Class TableColumnToSqlProxy
 		End Try
 	End Function
 
-	Private Function ShouldWriteLength(ByVal type As String) As Boolean
+	Private Shared Function ShouldWriteLength(ByVal type As String) As Boolean
 		Try
 			For Each s As String In HasLength
 				If String.Compare(type, s, True) = 0 Then

@@ -26,7 +26,7 @@ Public Class SyncTests
     End Function
 
     Private Shared Function Col(ByVal name As String, ByVal type As String, ByVal length As String, ByVal nullable As String) As Object()
-        Return New Object() {name, type, "no", length, "     ", "     ", nullable, "no", "no", "Latin1_General_CI_AS"}
+        Return New Object() {name, type, "no", length, "     ", "     ", nullable, "no", "no", If(type.EndsWith("char"), "Latin1_General_CI_AS", DBNull.Value)}
     End Function
 
     ''' <summary>
@@ -36,21 +36,27 @@ Public Class SyncTests
         Return Table("Sysobjects", "Name,id,xtype,Text,ParentName,DeleteTrigger,InsertTrigger,UpdateTrigger", rows)
     End Function
 
-    Private Shared Function Orders(ByVal withNote As Boolean, ByVal check As String, ByVal trigger As Boolean) As SyncTable
+    Private Const OrdersTrigger As String = "CREATE TRIGGER trOrders ON Orders FOR INSERT AS RETURN"
+
+    Private Shared Function OrdersHelp(ByVal withNote As Boolean, ByVal check As String) As DataSet
         Dim columns As New List(Of Object())
         columns.Add(Col("Id", "int", "4", "no"))
         columns.Add(Col("CustomerId", "int", "4", "yes"))
         columns.Add(Col("RowId", "uniqueidentifier", "16", "no"))
         If withNote Then columns.Add(Col("Note", "nvarchar", "100", "yes"))
-        Dim ds As DataSet = SpHelp("Orders", columns.ToArray(), New Object() {"Id", "1", "1", "0"}, "RowId", _
+        Return SpHelp("Orders", columns.ToArray(), New Object() {"Id", "1", "1", "0"}, "RowId", _
             New Object()() {New Object() {"PK_Orders", "clustered, unique, primary key located on PRIMARY", "Id"}}, _
             New Object()() {New Object() {"CHECK on column CustomerId", "CK_Customer", "", "", "Enabled", "Is_For_Replication", check}, _
                             New Object() {"DEFAULT on column CustomerId", "DF_Customer", "", "", "", "", "(0)"}, _
                             New Object() {"FOREIGN KEY", "FK_Customer", "No Action", "No Action", "Enabled", "Is_For_Replication", "CustomerId"}, _
                             New Object() {"", "", "", "", "", "", "REFERENCES Sales.dbo.Customers (Id)"}, _
                             New Object() {"PRIMARY KEY (clustered)", "PK_Orders", "", "", "", "", "Id"}})
+    End Function
+
+    Private Shared Function Orders(ByVal withNote As Boolean, ByVal check As String, ByVal trigger As Boolean) As SyncTable
+        Dim ds As DataSet = OrdersHelp(withNote, check)
         Dim triggers As DataTable = Info()
-        If trigger Then triggers.Rows.Add("trOrders", 7, "TR", "CREATE TRIGGER trOrders ON Orders FOR INSERT AS RETURN", "Orders", 0, 1, 0)
+        If trigger Then triggers.Rows.Add("trOrders", 7, "TR", OrdersTrigger, "Orders", 0, 1, 0)
         ds.Tables.Add(triggers)
         Return New SyncTable(ds)
     End Function
@@ -115,7 +121,8 @@ Public Class SyncTests
 
     ''' <summary>
     ''' Validate compares the source with the destination; Synchronize runs, on the destination, the
-    ''' SQL of each problem given a solution other than Skip.
+    ''' SQL of each problem given a solution other than Skip: here each problem's first solution, but
+    ''' for pOrders.
     ''' </summary>
     <Fact>
     Public Sub SqlSyncValidatesThenRunsTheChosenSolutionsOnTheDestination()
@@ -123,18 +130,18 @@ Public Class SyncTests
         Dim dst As New FakeDatabase()
         src.Info = Info(New Object() {"Orders", 1, "U", DBNull.Value, DBNull.Value, 0, 0, 0}, _
                         New Object() {"Customers", 2, "U", DBNull.Value, DBNull.Value, 0, 0, 0}, _
+                        New Object() {"trOrders", 6, "TR", OrdersTrigger, "Orders", 0, 1, 0}, _
                         New Object() {"vOrders", 3, "V", "CREATE VIEW vOrders AS SELECT 1", DBNull.Value, 0, 0, 0}, _
                         New Object() {"pOrders", 4, "P", "CREATE PROCEDURE pOrders AS SELECT 1", DBNull.Value, 0, 0, 0}, _
                         New Object() {"fOrders", 5, "FN", "CREATE FUNCTION fOrders() RETURNS int AS BEGIN RETURN 1 END", DBNull.Value, 0, 0, 0})
         dst.Info = Info(New Object() {"Orders", 1, "U", DBNull.Value, DBNull.Value, 0, 0, 0}, _
                         New Object() {"vOrders", 3, "V", "CREATE VIEW vOrders AS SELECT 2", DBNull.Value, 0, 0, 0}, _
                         New Object() {"fOrders", 5, "FN", "create function fOrders() returns int as begin return 1 end", DBNull.Value, 0, 0, 0})
-        src.SpHelp("EXEC SP_HELP 'Orders'") = Function() SpHelp("Orders", New Object()() {Col("Id", "int", "4", "no"), Col("Note", "nvarchar", "100", "yes")}, _
-                                                            New Object() {"No identity column defined.", "", "", ""}, "No rowguidcol column defined.", New Object()() {}, New Object()() {})
+        src.SpHelp("EXEC SP_HELP 'Orders'") = Function() OrdersHelp(True, "([CustomerId] > 0)")
         src.SpHelp("EXEC SP_HELP 'Customers'") = Function() SpHelp("Customers", New Object()() {Col("Id", "int", "4", "no")}, _
                                                             New Object() {"No identity column defined.", "", "", ""}, "No rowguidcol column defined.", New Object()() {}, New Object()() {})
-        dst.SpHelp("EXEC SP_HELP 'Orders'") = Function() SpHelp("Orders", New Object()() {Col("Id", "int", "4", "no")}, _
-                                                            New Object() {"No identity column defined.", "", "", ""}, "No rowguidcol column defined.", New Object()() {}, New Object()() {})
+        dst.SpHelp("EXEC SP_HELP 'Orders'") = Function() SpHelp("Orders", New Object()() {Col("Id", "int", "4", "no"), Col("CustomerId", "int", "4", "yes"), Col("RowId", "uniqueidentifier", "16", "no")}, _
+                                                            New Object() {"Id", "1", "1", "0"}, "RowId", New Object()() {}, New Object()() {})
 
         Dim source As New SyncSource("source", src.Connection(), "Sales")
         For Each o As SyncObject In New SyncObject() {New SyncObject("Orders", ObjectType.Table), New SyncObject("Customers", ObjectType.Table), _
@@ -149,16 +156,24 @@ Public Class SyncTests
 
         Assert.False(sync.Validate())
         Dim problems As SyncProblemCollection = sync.SyncProblems
-        Assert.Equal(New String() {"Column_Not_Found Orders", "Object_Not_Found Customers", "Object_Different vOrders", "Object_Not_Found pOrders"}, _
+        ' The trigger is one problem; sp_help lists the primary key as an index and as a constraint.
+        Assert.Equal(New String() {"Column_Not_Found Orders", "Index_Not_Found Orders", "Constraint_Not_Found Orders", "Constraint_Not_Found Orders", _
+                                   "Constraint_Not_Found Orders", "Constraint_Not_Found Orders", "Trigger_Not_Found Orders", _
+                                   "Object_Not_Found Customers", "Object_Different vOrders", "Object_Not_Found pOrders"}, _
             problems.Cast(Of SyncProblem)().Select(Function(p) p.Type.ToString() & " " & p.SyncObject.Name))
-        Assert.IsType(Of SyncTable)(problems(1).Args)
 
-        problems(0).Solution = SyncSolution.GetSolution(SyncSolutionType.Create)
-        problems(2).Solution = SyncSolution.GetSolution(SyncSolutionType.Alter)
-        problems(3).Solution = SyncSolution.GetSolution(SyncSolutionType.Create)
+        For Each p As SyncProblem In problems
+            p.Solution = SyncSolution.GetSolutions(p.Type)(0)
+        Next
+        problems(9).Solution = SyncSolution.GetSolution(SyncSolutionType.Skip)
         Assert.True(sync.Synchronize())
         Assert.Equal(New String() {"ALTER TABLE Orders ADD Note nvarchar(100) COLLATE Latin1_General_CI_AS ", _
-                                   "Alter VIEW vOrders AS SELECT 1", "CREATE PROCEDURE pOrders AS SELECT 1"}, dst.Commands)
+                                   "IF OBJECT_ID('PK_Orders') IS NULL ALTER TABLE Orders ADD CONSTRAINT PK_Orders PRIMARY KEY CLUSTERED (Id)", _
+                                   "ALTER TABLE Orders ADD CONSTRAINT CK_Customer CHECK ([CustomerId] > 0)", _
+                                   "ALTER TABLE Orders ADD CONSTRAINT DF_Customer DEFAULT (0) FOR CustomerId", _
+                                   "ALTER TABLE Orders ADD CONSTRAINT FK_Customer FOREIGN KEY (CustomerId) REFERENCES dbo.Customers (Id)", _
+                                   "IF OBJECT_ID('PK_Orders') IS NULL ALTER TABLE Orders ADD CONSTRAINT PK_Orders PRIMARY KEY (Id)", _
+                                   OrdersTrigger, "CREATE TABLE Customers (Id int NOT NULL)", "Alter VIEW vOrders AS SELECT 1"}, dst.Commands)
         Assert.Empty(src.Commands)
 
         dst.NonQueryResult = 0
@@ -169,6 +184,10 @@ Public Class SyncTests
         Dim p As New SyncProblem(Nothing, o, type, args)
         p.Solution = SyncSolution.GetSolution(solution)
         Return ProblemToSqlProxy.Create(p).GetSqlString()
+    End Function
+
+    Private Shared Function TableSql(ByVal type As SyncProblemType, ByVal o As SyncObject, ByVal expected As Object, ByVal actual As Object, ByVal solution As SyncSolutionType) As String
+        Return Sql(type, o, New TableValidationErrorArgs(type, Nothing, expected, actual), solution)
     End Function
 
     <Fact>
@@ -209,6 +228,33 @@ Public Class SyncTests
         was.Collation = "Latin1_General_CI_AS"
         Assert.Equal("ALTER TABLE T ALTER COLUMN Code nvarchar(50) NOT NULL DROP ROWGUIDCOL COLLATE Latin1_General_CS_AS ", _
             Sql(SyncProblemType.Column_Different, t, New TableValidationErrorArgs(SyncProblemType.Column_Different, "Code", code, was), SyncSolutionType.Alter))
+
+        ' A missing table: each column written as a column that is added.
+        Dim sourceTable As SyncTable = Orders(True, "([CustomerId] > 0)", True)
+        Dim o As New SyncObject("Orders", ObjectType.Table)
+        Assert.Equal("CREATE TABLE Orders (Id int NOT NULL IDENTITY(1,1), CustomerId int DEFAULT (0), RowId uniqueidentifier NOT NULL ROWGUIDCOL, " & _
+                     "Note nvarchar(100) COLLATE Latin1_General_CI_AS)", Sql(SyncProblemType.Object_Not_Found, o, sourceTable, SyncSolutionType.Create))
+
+        ' Indexes: made with their flags and columns in order. A different one is dropped as what the
+        ' destination holds, an index or a primary key, and made again, whichever solution is chosen.
+        Dim ix As New SyncIndex("IX_Code", "nonclustered, unique located on PRIMARY", New SyncColumn() {code, price})
+        Dim pk As New SyncIndex("IX_Code", "clustered, unique, primary key located on PRIMARY", New SyncColumn() {code})
+        Assert.Equal("CREATE UNIQUE NONCLUSTERED INDEX IX_Code ON T (Code, Price)", _
+            TableSql(SyncProblemType.Index_Not_Found, t, ix, Nothing, SyncSolutionType.Create))
+        Assert.Equal("ALTER TABLE T DROP CONSTRAINT IX_Code;CREATE UNIQUE NONCLUSTERED INDEX IX_Code ON T (Code, Price)", _
+            TableSql(SyncProblemType.Index_Different, t, ix, pk, SyncSolutionType.Alter))
+        Assert.Equal("DROP INDEX T.IX_Code;IF OBJECT_ID('IX_Code') IS NULL ALTER TABLE T ADD CONSTRAINT IX_Code PRIMARY KEY CLUSTERED (Code)", _
+            TableSql(SyncProblemType.Index_Different, t, pk, ix, SyncSolutionType.DeleteRecreate))
+
+        ' Constraints: a different one is dropped and added again.
+        Assert.Equal("ALTER TABLE Orders DROP CONSTRAINT CK_Customer;ALTER TABLE Orders ADD CONSTRAINT CK_Customer CHECK ([CustomerId] > 0)", _
+            TableSql(SyncProblemType.Constraint_Different, o, sourceTable.Constraints(0), Orders(True, "([CustomerId] > 1)", False).Constraints(0), SyncSolutionType.Alter))
+
+        ' Triggers: a different one follows its solution, as a view does.
+        Dim trigger As SyncTrigger = sourceTable.Triggers(0)
+        Assert.Equal("Alter TRIGGER trOrders ON Orders FOR INSERT AS RETURN", _
+            TableSql(SyncProblemType.Trigger_Different, o, trigger, trigger, SyncSolutionType.Alter))
+        Assert.Equal("DROP TRIGGER trOrders;" & OrdersTrigger, TableSql(SyncProblemType.Trigger_Different, o, trigger, trigger, SyncSolutionType.DeleteRecreate))
     End Sub
 
     <Fact>

@@ -127,7 +127,8 @@ Public Class SqlSync
 
     ''' <summary>
     ''' Only objects of type Table are checked here. A missing table is reported with its full
-    ''' source description. An existing table has its triggers compared first, then its structure.
+    ''' source description. An existing table has its structure, triggers included, compared by
+    ''' ValidateTable.
     ''' </summary>
     Friend Sub ValidateTables(ByVal Dest As SyncDestination)
         Try
@@ -151,9 +152,6 @@ Public Class SqlSync
                     inf2 = DestinationInfo.Select(Filter)
 
                     If inf2.Length > 0 Then
-                        'validate triggers
-                        ValidateTriggers(o, Dest)
-
                         'validate table
                         ValidateTable(o.Name, Dest)
                     Else
@@ -268,11 +266,12 @@ Public Class SqlSync
 
     ''' <summary>
     ''' Relies on CrtDst and CrtObj because the args carry neither. They describe the right table
-    ''' only while ValidateTables is on it.
+    ''' only while ValidateTables is on it. SyncTable reuses one args object for every error of a
+    ''' kind, so each problem keeps a copy.
     ''' </summary>
     Friend Sub ValidateTableError(ByVal sender As Object, ByVal e As TableValidationErrorArgs)
         Try
-            Problems.Add(New SyncProblem(CrtDst, CrtObj, e.Type, e))
+            Problems.Add(New SyncProblem(CrtDst, CrtObj, e.Type, New TableValidationErrorArgs(e.Type, e.Name, e.Expected, e.Actual)))
         Catch
 
         End Try

@@ -12,7 +12,8 @@ Public Class SyncProblem
 
     ''' <summary>
     ''' Depends on the problem type. It is a SyncTable for a missing table, source text for views,
-    ''' procedures, functions and triggers, and the event args for table errors.
+    ''' procedures and functions, and the event args for a table's columns, indexes, constraints
+    ''' and triggers.
     ''' </summary>
     Protected _args As Object
 
