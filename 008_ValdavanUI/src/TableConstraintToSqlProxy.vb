@@ -4,7 +4,8 @@ Imports System.Text
 ''' <summary>
 ''' Created by Create for Constraint_Not_Found and Constraint_Different problems. Args must hold
 ''' TableValidationErrorArgs whose Expected is the source SyncConstraint. A missing constraint is
-''' added with ALTER TABLE ... ADD CONSTRAINT; a different one is dropped and added again.
+''' added with ALTER TABLE ... ADD CONSTRAINT; a different one is dropped and added again. A DEFAULT
+''' first drops the default that the column holds, if any, when the statement runs.
 ''' </summary>
 Public Class TableConstraintToSqlProxy
 	Inherits ProblemToSqlProxy
@@ -33,6 +34,10 @@ Public Class TableConstraintToSqlProxy
 				Case SyncConstraintType.Check
 					sb.AppendFormat("ALTER TABLE {0} ADD CONSTRAINT {1} CHECK {2}", table, expected.Name, expected.Expression)
 				Case SyncConstraintType.DefaultValue
+					' ColumnCreate writes the default inline, under a name that SQL Server chose, and a
+					' column holds only one default.
+					sb.AppendFormat("DECLARE @d sysname SELECT @d = OBJECT_NAME(cdefault) FROM syscolumns WHERE id = OBJECT_ID('{0}') AND name = '{1}' " & _
+						"IF @d IS NOT NULL EXEC('ALTER TABLE {0} DROP CONSTRAINT ' + @d);", Replace(table, "'", "''"), Replace(expected.Column.Name, "'", "''"))
 					sb.AppendFormat("ALTER TABLE {0} ADD CONSTRAINT {1} DEFAULT {2} FOR {3}", table, expected.Name, expected.Expression, expected.Column.Name)
 				Case SyncConstraintType.PrimaryKey
 					' sp_help lists a primary key among the indexes too, and that problem may have

@@ -170,7 +170,8 @@ Public Class SyncTests
         Assert.Equal(New String() {"ALTER TABLE Orders ADD Note nvarchar(100) COLLATE Latin1_General_CI_AS ", _
                                    "IF OBJECT_ID('PK_Orders') IS NULL ALTER TABLE Orders ADD CONSTRAINT PK_Orders PRIMARY KEY CLUSTERED (Id)", _
                                    "ALTER TABLE Orders ADD CONSTRAINT CK_Customer CHECK ([CustomerId] > 0)", _
-                                   "ALTER TABLE Orders ADD CONSTRAINT DF_Customer DEFAULT (0) FOR CustomerId", _
+                                   "DECLARE @d sysname SELECT @d = OBJECT_NAME(cdefault) FROM syscolumns WHERE id = OBJECT_ID('Orders') AND name = 'CustomerId' " & _
+                                   "IF @d IS NOT NULL EXEC('ALTER TABLE Orders DROP CONSTRAINT ' + @d);ALTER TABLE Orders ADD CONSTRAINT DF_Customer DEFAULT (0) FOR CustomerId", _
                                    "ALTER TABLE Orders ADD CONSTRAINT FK_Customer FOREIGN KEY (CustomerId) REFERENCES dbo.Customers (Id)", _
                                    "IF OBJECT_ID('PK_Orders') IS NULL ALTER TABLE Orders ADD CONSTRAINT PK_Orders PRIMARY KEY (Id)", _
                                    OrdersTrigger, "CREATE TABLE Customers (Id int NOT NULL)", "Alter VIEW vOrders AS SELECT 1"}, dst.Commands)
