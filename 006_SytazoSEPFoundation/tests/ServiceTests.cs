@@ -94,11 +94,15 @@ namespace Sytazo.SEP.Foundation.Tests
         public void SingleLogin_RightAndWrongPassword()
         {
             var account = SEPService.AccountService;
+            var logined = 0;
+            account.UserLogined += (s, e) => logined++;
             Assert.False(account.SingleLogin("teacher", "654321"));
             Assert.False(account.IsLogged);
+            Assert.Equal(0, logined);
 
             Assert.True(account.SingleLogin("teacher", "123456"));
             Assert.Equal("Teacher Wang", account.CurrentUser.UserName);
+            Assert.Equal(1, logined);
             Assert.Equal(CryptoHelper.Encrypt32("123456"), account.CurrentUser.Password);
             Assert.False(string.IsNullOrEmpty(account.TokenId));
 
@@ -177,9 +181,11 @@ namespace Sytazo.SEP.Foundation.Tests
         [Fact]
         public void LoadMetadata_LoadsTeachingProcess_AndPostsARepeatedRequestOnce()
         {
+            Assert.False(SEPService.CloudResourceService.LoadMetadata(new GetMetadataRequest()).Succeed);
             var cloud = LoggedIn();
             var response = cloud.LoadMetadata(new GetMetadataRequest());
             Assert.True(response.Succeed);
+            Assert.NotNull(response.Metadata);
             Assert.Equal(new[] { "primary", "junior" }, cloud.ResourceStages.Select(s => s.Value));
             Assert.Equal(3, cloud.ResourceGrades.Count);
             Assert.Equal("Comparing", cloud.TeachingProcessItems.Single().Chapter.Name);

@@ -135,8 +135,8 @@ namespace Sytazo.SEP.Foundation.Services
                 CurrentUser.UserId = userId;
                 CurrentUser.Password = request.Password;
                 CurrentUser.UserPhoto = response.UserPhoto;
+                OnLogined();
             }
-            OnLogined();
             return IsLogged;
         }
 

@@ -71,6 +71,7 @@ namespace Sytazo.SEP.Foundation.Services
                 ResourceSubjects = response.Metadata.Subjects;
                 ResourceVersions = response.Metadata.Versions;
             }
+            else _lastGetMetadataRequest = null;
             return response;
         }
 

@@ -43,9 +43,10 @@ namespace Sytazo.SEP.Foundation.CloudResource.Request_
         #region Equals
         public bool Equals(GetMetadataRequest other)
         {
-            return other.Stage.Equals(Stage)
-                && other.Subject.Equals(Subject)
-                && other.Version.Equals(Version);
+            return other != null
+                && string.Equals(other.Stage, Stage)
+                && string.Equals(other.Subject, Subject)
+                && string.Equals(other.Version, Version);
         }
 
         public override bool Equals(object obj)
