@@ -86,9 +86,10 @@ Partial Public Class MainForm
         Me.PopulateCounterNameListBox(Me.IxtaTiaMeterGeneric, Me.meterCounterNameListBox)
 
         ' Setting the index raises SelectedIndexChanged. That resets each display to the first
-        ' name in sorted order, not the designer's counter.
-        Me.graphCounterNameListBox.SelectedIndex = 0
-        Me.meterCounterNameListBox.SelectedIndex = 0
+        ' name in sorted order, not the designer's counter. A list left empty by a failed
+        ' lookup has no first name, and its display keeps the designer's counter.
+        If Me.graphCounterNameListBox.Items.Count > 0 Then Me.graphCounterNameListBox.SelectedIndex = 0
+        If Me.meterCounterNameListBox.Items.Count > 0 Then Me.meterCounterNameListBox.SelectedIndex = 0
     End Sub
 
 End Class

@@ -30,4 +30,14 @@ Public Class GenericMetersTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ACategoryThatCannotBeReadLeavesItsListEmpty()
+        Using form As New GenericMeters.MainForm()
+            Ui.Find(Of IxtaTiaGraphGeneric)(form, "IxtaTiaGraphGeneric").CategoryName = "No Such Category"
+            form.Show()
+            Assert.Empty(Ui.Find(Of ListBox)(form, "graphCounterNameListBox").Items)
+            Assert.Equal(0, Ui.Find(Of ListBox)(form, "meterCounterNameListBox").SelectedIndex)
+        End Using
+    End Sub
+
 End Class
