@@ -23,7 +23,7 @@ Public Class DataGridBinaryColumn : Inherits DataGridTextBoxColumn
 
         Try
             Dim v As Object = MyBase.GetColumnValueAtRow(source, rowNum)
-            Dim a() As Byte = CType(v, Byte())
+            Dim a() As Byte = TryCast(v, Byte())
 
             If a Is Nothing Then
                 Return v            ' it's NULL, don't display
@@ -35,7 +35,7 @@ Public Class DataGridBinaryColumn : Inherits DataGridTextBoxColumn
                 sb.AppendFormat("{0:X2} ", a(ac))
             Next
             ' Removes the space left after the last pair.
-            sb.Remove(sb.Length() - 1, 1)
+            If sb.Length() > 0 Then sb.Remove(sb.Length() - 1, 1)
             Return sb.ToString()
         Catch
         End Try
@@ -48,17 +48,17 @@ Public Class DataGridBinaryColumn : Inherits DataGridTextBoxColumn
         ByVal rowNum As Integer, _
         ByVal value As Object)
         Try
-            ' Empty text is stored as DBNull, not as a zero-length array.
-            If value Is Nothing OrElse value.ToString.Length = 0 Then
+            ' Empty or blank text is stored as DBNull, not as a zero-length array.
+            If value Is Nothing OrElse value.ToString.Trim.Length = 0 Then
                 MyBase.SetColumnValueAtRow(source, rowNum, System.DBNull.Value)
                 Exit Sub
             End If
 
-            ' Each space-separated token is read as one base-16 byte, so "0A FF" becomes {10,
+            ' Each token between spaces is read as one base-16 byte, so "0A FF" becomes {10,
             ' 255}. A token that is not hex or is above FF makes Convert.ToByte throw, and the
             ' stored value is then left unchanged.
             Dim data() As String = _
-                value.ToString.Trim.Split(New Char() {" "c})
+                value.ToString.Trim.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
 
             Dim vData(data.Length - 1) As Byte
             Dim ac As Integer

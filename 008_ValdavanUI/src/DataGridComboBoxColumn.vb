@@ -126,8 +126,9 @@ Public Class DataGridComboBoxColumn : Inherits DataGridColumnStyle
             If inEdit Then
                 Try
                     ' Take the value from the combobox and put it in the grid
+                    ' With no item selected, the stored value stays.
                     Dim Value As Object = combo.SelectedItem
-                    SetColumnValueAtRow(dataSource, rowNum, Value)
+                    If Not Value Is Nothing Then SetColumnValueAtRow(dataSource, rowNum, Value)
                 Catch ex As Exception
                     ' Exceptions can be thrown on set back, for example
                     ' when a primary key can't be changed, or when the 
@@ -295,11 +296,11 @@ Public Class DataGridComboBoxColumn : Inherits DataGridColumnStyle
          ByVal value As Object) As Integer
 
         Try
-            Dim newLineIndex As Integer = 0
+            Dim newLineIndex As Integer = -1
             Dim newLines As Integer = 0
             Dim s As String = GetText(value)
-            ' Counts one line per CRLF found from index 1 onward, plus one when the search
-            ' returns -1. For example, "A" & vbCrLf & "B" counts 2 lines, giving a height of 2
+            ' Counts one line per CRLF found, plus one when the search returns -1, so empty text
+            ' is one line. For example, "A" & vbCrLf & "B" counts 2 lines, giving a height of 2
             ' * FontHeight + 1.
             While newLineIndex <> -1
                 newLineIndex = s.IndexOf(vbCrLf, newLineIndex + 1)
@@ -420,6 +421,8 @@ Public Class DataGridComboBoxColumn : Inherits DataGridColumnStyle
             Dim foreBrush As New SolidBrush(Me.DataGridTableStyle.ForeColor)
 
             PaintText(g, bounds, text, backBrush, foreBrush, alignToRight)
+            backBrush.Dispose()
+            foreBrush.Dispose()
         Catch
         End Try
 

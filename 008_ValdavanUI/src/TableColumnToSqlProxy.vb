@@ -128,8 +128,9 @@ Public Class TableColumnToSqlProxy
 	End Function
 
 	''' <summary>
-	''' The type is always restated. Only nullability, ROWGUIDCOL and collation differences add
-	''' clauses.
+	''' The type is always restated, then a different collation, then NOT NULL (or NULL where the
+	''' column becomes nullable), as ALTER COLUMN takes them. A ROWGUIDCOL difference is a second
+	''' statement, as it cannot share an ALTER COLUMN with the type.
 	''' </summary>
 	Private Function ColumnAlter(ByVal actual As SyncColumn, ByVal expected As SyncColumn) As String
 		Dim s As String
@@ -137,7 +138,12 @@ Public Class TableColumnToSqlProxy
 			Dim sb As New StringBuilder()
 
 			sb.AppendFormat("ALTER COLUMN {0} {1} ", expected.Name, ColumnTypeCreate(actual, expected))
-			If expected.Nullable <> actual.Nullable Then
+			' Collations are compared ignoring case, so a difference in case alone emits nothing.
+			If Not IsNothing(expected.Collation) AndAlso expected.Collation.Length > 0 AndAlso _
+				String.Compare(expected.Collation, actual.Collation, True) <> 0 Then
+				sb.AppendFormat("COLLATE {0} ", expected.Collation)
+			End If
+			If expected.Nullable <> actual.Nullable OrElse Not expected.Nullable Then
 				If expected.Nullable Then
 					sb.Append("NULL ")
 				Else
@@ -145,16 +151,12 @@ Public Class TableColumnToSqlProxy
 				End If
 			End If
 			If expected.IsGuid <> actual.IsGuid Then
+				sb.AppendFormat(";ALTER TABLE {0} ALTER COLUMN {1} ", problem.SyncObject.Name, expected.Name)
 				If expected.IsGuid Then
 					sb.Append("ADD ROWGUIDCOL ")
 				Else
 					sb.Append("DROP ROWGUIDCOL ")
 				End If
-			End If
-			' Collations are compared ignoring case, so a difference in case alone emits nothing.
-			If Not IsNothing(expected.Collation) AndAlso expected.Collation.Length > 0 AndAlso _
-				String.Compare(expected.Collation, actual.Collation, True) <> 0 Then
-				sb.AppendFormat("COLLATE {0} ", expected.Collation)
 			End If
 			s = sb.ToString
 		Catch

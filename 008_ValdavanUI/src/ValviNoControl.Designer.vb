@@ -12,7 +12,7 @@ Partial Public Class ValviNoControl
 
                 Dim _t As Thread = _thread
                 If Not _t Is Nothing Then
-                    If _t.ThreadState = Threading.ThreadState.Suspended Then
+                    If (_t.ThreadState And Threading.ThreadState.Suspended) <> 0 Then
                         _t.Resume()
                     End If
 

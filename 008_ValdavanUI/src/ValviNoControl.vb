@@ -138,6 +138,7 @@ Partial Public Class ValviNoControl
 
                 ' The OK button was clicked, lets try to refresh the tree
                 ' with this new connection.
+                Me.Conn = cf.GetConnectionInfo()
 
                 ' First, hide this window, don't ever show it again.
                 cf.Hide()
@@ -147,6 +148,8 @@ Partial Public Class ValviNoControl
                 ' the tree reload starts.
                 Application.DoEvents()
                 RefreshTree()
+            Else
+                cf.Dispose()
             End If
         Catch
         End Try
@@ -317,12 +320,16 @@ Partial Public Class ValviNoControl
     End Sub
 
     ''' <summary>
-    ''' ShowCompleteOnGuiThread sets control properties directly, so this must be called on the UI
-    ''' thread.
+    ''' ShowCompleteOnGuiThread sets control properties directly, so from the loader thread it is
+    ''' posted to the UI thread, where it runs after the node additions posted before it.
     ''' </summary>
     Public Sub ShowComplete(ByVal Count As Integer)
         Try
-            ShowCompleteOnGuiThread(Count)
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of Integer)(AddressOf ShowCompleteOnGuiThread), Count)
+            Else
+                ShowCompleteOnGuiThread(Count)
+            End If
         Catch
         End Try
     End Sub
@@ -836,10 +843,12 @@ Partial Public Class ValviNoControl
             End While
 
             RefreshTree()
-            ' Join blocks the UI thread until the loader thread ends. The node additions it posts
-            ' with BeginInvoke are only processed after this handler returns, which is why the
-            ' saved path is applied by tmrUpdateTreeSelection and not here.
-            _thread.Join()
+            ' While it waits for the loader thread to end, the UI thread runs the progress updates
+            ' and node additions that the loader posts with BeginInvoke. The saved path is applied
+            ' by tmrUpdateTreeSelection.
+            While Not _thread.Join(50)
+                Application.DoEvents()
+            End While
             Console.WriteLine("Refresh: " & Thread.CurrentThread.Name & " - " & Environment.TickCount.ToString())
 
         Catch
@@ -888,6 +897,8 @@ Partial Public Class ValviNoControl
 
                 Application.DoEvents()
                 RefreshTree()
+            Else
+                frmConnect.Dispose()
             End If
         Catch
         End Try
@@ -1110,7 +1121,7 @@ Partial Public Class ValviNoControl
                     Conn.CurrentDB = sDB
                     ' CurrentDB was set to the root node's database just above, so the DROP runs
                     ' there.
-                    Dim r As Integer = Conn.DBHelper.RunNonQuery(String.Format("DROP Table {0}", tName))
+                    Dim r As Integer = Conn.DBHelper.RunNonQuery(String.Format("DROP Table [{0}]", tName.Replace("]", "]]")))
 
                     ' A return of -1 counts as success. For Access connections the node is removed
                     ' whatever the return value.
@@ -1162,6 +1173,7 @@ Partial Public Class ValviNoControl
 
                 Conn.DBHelper.AddLogin(lc.txtName.Text, lt, ga, lc.txtPassword.Text, lc.cmbDefaultDB.Text)
             End If
+            lc.Dispose()
         Catch
         End Try
     End Sub
@@ -1174,6 +1186,7 @@ Partial Public Class ValviNoControl
             If dc.ShowDialog = DialogResult.OK Then
                 Conn.DBHelper.DropLogin(dc.cmbLoginName.Text)
             End If
+            dc.Dispose()
         Catch
         End Try
     End Sub
@@ -1229,7 +1242,7 @@ Partial Public Class ValviNoControl
     Public Function GetDatabase(ByVal node As TreeNode) As String
         Try
             ' The tag match ignores case, so "Database" and "DATABASE" also stop the walk.
-            While Not IsNothing(node) And Not String.Compare(node.Tag.ToString(), "database", True) = 0
+            While Not IsNothing(node) AndAlso Not String.Compare(Convert.ToString(node.Tag), "database", True) = 0
                 node = node.Parent
             End While
 
@@ -1253,6 +1266,7 @@ Partial Public Class ValviNoControl
             If vp.ShowDialog() = DialogResult.OK Then
                 MsgBox("Saved the modifications to permissions!")
             End If
+            vp.Dispose()
         Catch
         End Try
     End Sub

@@ -1,4 +1,5 @@
 Imports Valdavan.UI
+Imports Valdavan.UI.Data
 
 Public Class ControlTests
     <Fact>
@@ -62,6 +63,9 @@ Public Class ControlTests
             Assert.True(WaitFor(Function() tree.Nodes.Count = 2 AndAlso tree.Nodes(0).Nodes.Count = 6 AndAlso tree.Nodes(0).Nodes(0).Nodes.Count = 1))
             Assert.Equal("Sales", tree.Nodes(0).Text)
             Assert.Equal("Logins", tree.Nodes(1).Text)
+            ' The end of the load is shown on the UI thread, after the nodes: the first is chosen.
+            Assert.True(WaitFor(Function() tree.SelectedNode Is tree.Nodes(0)))
+            Assert.Equal("Connected to Server: localhost", Find(Of Label)(ctl, "lblTopLeft").Text)
 
             tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes(0)
             Application.DoEvents()
@@ -78,5 +82,12 @@ Public Class ControlTests
             ctl.Dispose()
             f.Dispose()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnAccessConnectionKeepsItsType()
+        Dim conn As New ConnectionInfo("orders.mdb", "", "admin", "", ConnectionInfo.ConnectionType.AccessConn)
+        Assert.Equal(ConnectionInfo.ConnectionType.AccessConn, conn.Tip)
+        Assert.IsType(Of AccessDatabaseHelper)(conn.DBHelper)
     End Sub
 End Class

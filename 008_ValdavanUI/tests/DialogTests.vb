@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports Valdavan.UI
 Imports Valdavan.UI.Dialogs
 
@@ -7,6 +8,11 @@ Public Class DialogTests
     ''' </summary>
     <Fact>
     Public Sub CreateTableSavesOneCreateStatement()
+        ' A query tool whose window was closed is no longer the one the menu's form takes.
+        Dim closed As New FakeDatabase()
+        Dim gone As ValviNoControl = NewControl()
+        gone.Connection = closed.Connection()
+        Host(gone).Dispose()
         Dim db As New FakeDatabase()
         Dim ctl As ValviNoControl = NewControl()
         Try
@@ -24,6 +30,7 @@ Public Class DialogTests
 
             Assert.Equal(New String() {"CREATE TABLE [Items] ([Id] [int] NOT NULL, [Co]]de] [nchar](10) NULL, PRIMARY KEY ([Id]))"}, db.Commands)
             Assert.True(dlg.IsDisposed)
+            Assert.Empty(closed.Commands)
         Finally
             ctl.Dispose()
         End Try
@@ -49,6 +56,15 @@ Public Class DialogTests
             columns.Rows(2).Delete()
             columns.Rows.Add("Note", "varchar", 20, True)
             Find(Of TextBox)(dlg, "txtPrimaryKey").Text = "Name"
+            ' A key typed in the type cell that starts no type name leaves the type as it was.
+            Dim grid As DataGrid = Find(Of DataGrid)(dlg, "grdColumns")
+            Dim colType As DataGridColumnStyle = grid.TableStyles(0).GridColumnStyles(1)
+            Dim cm As CurrencyManager = CType(grid.BindingContext(columns), CurrencyManager)
+            Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+            GetType(DataGridColumnStyle).GetMethod("Edit", flags, Nothing, New Type() {GetType(CurrencyManager), GetType(Integer), _
+                GetType(Rectangle), GetType(Boolean), GetType(String), GetType(Boolean)}, Nothing).Invoke(colType, New Object() {cm, 0, grid.GetCellBounds(0, 1), False, "q", True})
+            GetType(DataGridColumnStyle).GetMethod("Commit", flags).Invoke(colType, New Object() {cm, 0})
+            Assert.Equal("int", columns.Rows(0)("Type"))
 
             Find(Of Button)(dlg, "btnSave").PerformClick()
 

@@ -152,7 +152,7 @@ Public Class SyncTests
         destinations.Add(New SyncDestination("copy", dst.Connection(), "Sales"))
         Dim sync As New SqlSync(source, destinations)
 
-        Assert.False(sync.Synchronize())
+        Assert.Throws(Of SyncException)(Function() sync.Synchronize())
 
         Assert.False(sync.Validate())
         Dim problems As SyncProblemCollection = sync.SyncProblems
@@ -179,6 +179,12 @@ Public Class SyncTests
 
         dst.NonQueryResult = 0
         Assert.False(sync.Synchronize())
+
+        ' A destination that cannot be read, or none at all, throws and leaves nothing validated.
+        dst.Info = Nothing
+        Assert.ThrowsAny(Of Exception)(Function() sync.Validate())
+        Assert.Throws(Of SyncException)(Function() sync.Synchronize())
+        Assert.Throws(Of SyncException)(Function() New SqlSync(source, New SyncDestinationCollection()).Validate())
     End Sub
 
     Private Shared Function Sql(ByVal type As SyncProblemType, ByVal o As SyncObject, ByVal args As Object, ByVal solution As SyncSolutionType) As String
@@ -227,7 +233,14 @@ Public Class SyncTests
         was.Name = "Code"
         was.IsGuid = True
         was.Collation = "Latin1_General_CI_AS"
-        Assert.Equal("ALTER TABLE T ALTER COLUMN Code nvarchar(50) NOT NULL DROP ROWGUIDCOL COLLATE Latin1_General_CS_AS ", _
+        Assert.Equal("ALTER TABLE T ALTER COLUMN Code nvarchar(50) COLLATE Latin1_General_CS_AS NOT NULL ;ALTER TABLE T ALTER COLUMN Code DROP ROWGUIDCOL ", _
+            Sql(SyncProblemType.Column_Different, t, New TableValidationErrorArgs(SyncProblemType.Column_Different, "Code", code, was), SyncSolutionType.Alter))
+        ' A NOT NULL column that differs in its length alone stays NOT NULL.
+        was = New SyncColumn()
+        was.Name = "Code"
+        was.Nullable = False
+        was.Collation = code.Collation
+        Assert.Equal("ALTER TABLE T ALTER COLUMN Code nvarchar(50) NOT NULL ", _
             Sql(SyncProblemType.Column_Different, t, New TableValidationErrorArgs(SyncProblemType.Column_Different, "Code", code, was), SyncSolutionType.Alter))
 
         ' A missing table: each column written as a column that is added.

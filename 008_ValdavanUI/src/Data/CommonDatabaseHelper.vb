@@ -55,9 +55,10 @@ Namespace Data
                 'Pass string and connection to SQL command object
                 Command = New System.Data.OleDb.OleDbCommand(QryString, Me.Conn.Cn)
                 Command.CommandType = CommandType.Text
-                ' When the command fails, the error is swallowed and Nothing is returned.
+                ' When the command fails, the error reaches the caller.
                 Return ReturnDataSet(Command)
             Catch
+                Throw
             End Try
         End Function
 
@@ -82,6 +83,7 @@ Namespace Data
                 adp.Fill(ds)
                 Return ds
             Catch
+                Throw
             End Try
         End Function
         ' Runs a command of a particular database and returns the number of affected rows
@@ -93,9 +95,10 @@ Namespace Data
             New System.Data.OleDb.OleDbCommand(command, Me.Conn.Cn)
                 cmd.CommandType = CommandType.Text
                 ' The result is the count of affected rows, or -1 for statements that change no
-                ' rows.
+                ' rows. A failure is logged and shown to the user, and gives 0.
                 Return cmd.ExecuteNonQuery
-            Catch
+            Catch ex As Exception
+                Log.WriteErrorToLogAndNotifyUser(ex.Message)
             End Try
         End Function
 

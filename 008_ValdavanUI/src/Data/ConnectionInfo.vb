@@ -38,6 +38,7 @@ Public Class ConnectionInfo
             Me.UID = UserName
             Me.Password = Password
             _integratedSecurity = False
+            _tip = Type
             Select Case Type
                 Case ConnectionType.AccessConn
                     _dbhelper = New AccessDatabaseHelper(Me)
@@ -199,8 +200,8 @@ Public Class ConnectionInfo
         End Get
         Set(ByVal Value As String)
             ' The raw name is stored, but open connections switch to a bracketed form, for example
-            ' "Sales" becomes "[Sales]". If ChangeDatabase fails, the error is swallowed and the
-            ' stored name still changes.
+            ' "Sales" becomes "[Sales]". If ChangeDatabase fails, both connections are reset, so the
+            ' next read of Cn or SqlCn opens one on the stored name or throws.
             Try
                 _currentdb = Value
                 If Not IsNothing(Value) Then
@@ -229,6 +230,7 @@ Public Class ConnectionInfo
                 End If
 
             Catch
+                ResetConnection()
             End Try
         End Set
     End Property
@@ -248,7 +250,7 @@ Public Class ConnectionInfo
 
             If Not _SqlCn Is Nothing Then
                 _SqlCn.Close()
-                _SqlCn.Close()
+                _SqlCn.Dispose()
                 _SqlCn = Nothing
 
             End If
@@ -286,14 +288,16 @@ Public Class ConnectionInfo
 
                     End If
 
-                    ' If Open fails, the getter returns Nothing. The unopened object stays cached,
-                    ' so later reads return it unopened until ResetConnection.
+                    ' If Open fails, the error reaches the caller and nothing is cached, so the next
+                    ' read tries again.
                     _Cn.Open()
                 End If
 
                 Return _Cn
 
             Catch
+                _Cn = Nothing
+                Throw
             End Try
         End Get
         Set(ByVal Value As OleDbConnection)
@@ -316,7 +320,7 @@ Public Class ConnectionInfo
 
     ''' <summary>
     ''' For AccessConn the exception is caught by this getter's own Catch, so the caller gets
-    ''' Nothing.
+    ''' Nothing. If Open fails, the error reaches the caller and nothing is cached.
     ''' </summary>
     Public Property SqlCn() As SqlConnection
         Get
@@ -347,6 +351,9 @@ Public Class ConnectionInfo
 
                 Return _SqlCn
 
+            Catch When _SqlCn IsNot Nothing
+                _SqlCn = Nothing
+                Throw
             Catch
             End Try
         End Get

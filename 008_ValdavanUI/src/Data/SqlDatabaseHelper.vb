@@ -18,7 +18,7 @@ Namespace Data
         Public Overrides Function GetDatabases() As DataSet
             Try
                 ' CurrentDB is restored in Finally so later calls keep the caller's database even
-                ' when the query fails. Any exception makes this return Nothing.
+                ' when the query fails. Any exception reaches the caller.
                 Dim sSaveDB As String = Conn.CurrentDB
                 Conn.CurrentDB = "master"
                 Try
@@ -28,6 +28,7 @@ Namespace Data
                     Conn.CurrentDB = sSaveDB
                 End Try
             Catch ex As Exception
+                Throw
             End Try
         End Function
         ''' <summary>
@@ -256,6 +257,7 @@ Namespace Data
 
                 Return newds
             Catch ex As Exception
+                Throw
             End Try
         End Function
 
@@ -297,6 +299,7 @@ Namespace Data
                     Log.WriteErrorToLogAndNotifyUser(ex.ToString())
                 End Try
             Catch ex As Exception
+                Log.WriteErrorToLogAndNotifyUser(ex.ToString())
             End Try
         End Sub
 
@@ -363,6 +366,7 @@ Namespace Data
                 cmd.Parameters.Add("@loginame", Name)
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
+                Log.WriteErrorToLogAndNotifyUser(ex.ToString())
             End Try
         End Sub
 
@@ -450,6 +454,8 @@ Namespace Data
                                 iAction = ActionType.Execute
                             ElseIf String.Compare(sCrud, "references", True) = 0 Then
                                 iAction = ActionType.References
+                            Else
+                                Continue While
                             End If
                             sTemp = dr.GetString(6)
 
@@ -462,9 +468,12 @@ Namespace Data
                                 If AllUsers Then
                                     ' arUsers and dt rows are added in step, so an index into
                                     ' arUsers is also a row index. A grantee missing from
-                                    ' sp_helpuser gives -1, and dt.Rows(-1) throws, so the whole
-                                    ' call returns Nothing.
+                                    ' sp_helpuser, such as a database role, gets its row here.
                                     iRow = arUsers.IndexOf(sUserName)
+                                    If iRow = -1 Then
+                                        iRow = arUsers.Add(sUserName)
+                                        dt.Rows.Add(New Object() {sUserName, 0, 0, 0, 0, 0, 0})
+                                    End If
                                     drNew = dt.Rows(iRow)
                                 Else
                                     drNew = dt.Rows.Add(New Object() {sUserName, 0, 0, 0, 0, 0, 0})
@@ -528,6 +537,7 @@ Namespace Data
                 cmd.Parameters.AddWithValue("@username", UserName)
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
+                Log.WriteErrorToLogAndNotifyUser(ex.ToString())
             End Try
         End Sub
 

@@ -73,6 +73,7 @@ Public Class ConnectForm
                     ServerName.Text = ofd.FileName
                     UID.Text = "admin"
                 End If
+                ofd.Dispose()
             Else
                 ServerName.Text = ""
             End If

@@ -59,7 +59,8 @@ Namespace Dialogs
                 Dim ds As DataSet = Conn.DBHelper.GetDatabases
                 cmbDefaultDB.DataSource = ds.Tables(0)
                 cmbDefaultDB.DisplayMember = "name"
-            Catch
+            Catch ex As Exception
+                Log.WriteErrorToLogAndNotifyUser(ex.Message)
             End Try
         End Sub
 

@@ -46,7 +46,8 @@ Public Class DropLoginForm
             cmbLoginName.DataSource = ds.Tables(0)
             ' The first table from GetLogins must have a LoginName column.
             cmbLoginName.DisplayMember = "LoginName"
-        Catch
+        Catch ex As Exception
+            Log.WriteErrorToLogAndNotifyUser(ex.Message)
         End Try
     End Sub
 

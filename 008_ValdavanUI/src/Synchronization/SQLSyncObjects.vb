@@ -186,7 +186,7 @@ Namespace Synchronization
                 If Me.PrimaryKey <> Index.PrimaryKey Then Return False
 
                 ' Compare Columns
-                If Me.Columns Is Nothing And Not (Index.Columns Is Nothing) Then Return False
+                If Me.Columns Is Nothing OrElse Index.Columns Is Nothing Then Return Me.Columns Is Index.Columns
                 If Me.Columns.Length <> Index.Columns.Length Then Return False
 
                 Dim i As Integer

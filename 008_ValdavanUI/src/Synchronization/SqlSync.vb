@@ -45,7 +45,7 @@ Public Class SqlSync
                     Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
                 End If
             Catch
-
+                Throw
             End Try
         End Get
     End Property
@@ -53,7 +53,8 @@ Public Class SqlSync
     ''' <summary>
     ''' Each problem whose solution is not Skip is turned into SQL by its proxy and run on that
     ''' problem's destination. True only when every such problem gave SQL that ran (-1 from
-    ''' RunNonQuery, as for a dropped table). Without Validate, Problems is Nothing and nothing runs.
+    ''' RunNonQuery, as for a dropped table). Without Validate, it throws a SyncException and nothing
+    ''' runs.
     ''' </summary>
     Public Function Synchronize() As Boolean Implements ISync.Synchronize
         Try
@@ -75,6 +76,8 @@ Public Class SqlSync
                 End If
             Next
             Return allRan
+        Catch ex As SyncException
+            Throw
         Catch
 
         End Try
@@ -82,7 +85,8 @@ Public Class SqlSync
 
     ''' <summary>
     ''' Returns True only when no destination differs from the source. Problems is rebuilt on every
-    ''' call, so results of an earlier run are dropped.
+    ''' call, so results of an earlier run are dropped. A missing source or destination, or a
+    ''' database that cannot be read, throws and leaves it not validated.
     ''' </summary>
     Public Function Validate() As Boolean Implements ISync.Validate
         Try
@@ -121,7 +125,8 @@ Public Class SqlSync
             ' any were.
             Return Problems.Count = 0
         Catch
-
+            Validated = False
+            Throw
         End Try
     End Function
 
@@ -146,7 +151,7 @@ Public Class SqlSync
 
                     ' xtype 'U' limits the match to user tables, so a view or procedure with the
                     ' same name is not taken for the table.
-                    Filter = "name='" & o.Name & "' AND xtype='U'"
+                    Filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='U'"
 
                     inf1 = SourceInfo.Select(Filter)
                     inf2 = DestinationInfo.Select(Filter)
@@ -162,7 +167,7 @@ Public Class SqlSync
                 End If
             Next
         Catch
-
+            Throw
         End Try
     End Sub
 
@@ -180,7 +185,7 @@ Public Class SqlSync
             Dim dinf() As DataRow
             Dim filter As String
             ' ParentName selects the triggers that belong to this table.
-            filter = "ParentName='" & tname & "' AND xtype='TR'"
+            filter = "ParentName='" & tname.Replace("'", "''") & "' AND xtype='TR'"
             sinf = SourceInfo.Select(filter)
             dinf = DestinationInfo.Select(filter)
 
@@ -240,7 +245,7 @@ Public Class SqlSync
 
             Return New SyncTable(ds)
         Catch
-
+            Throw
         End Try
     End Function
 
@@ -260,7 +265,7 @@ Public Class SqlSync
 
             stbl1.Validate(stbl2)
         Catch
-
+            Throw
         End Try
     End Sub
 
@@ -279,7 +284,8 @@ Public Class SqlSync
 
     ''' <summary>
     ''' Compares view text ignoring case only, so any change in spacing or comments counts as a
-    ''' difference. The source text becomes the args of either problem.
+    ''' difference. The source text becomes the args of either problem. A name that the source
+    ''' lacks is skipped.
     ''' </summary>
     Friend Sub ValidateViews(ByVal Dest As SyncDestination)
         Try
@@ -293,10 +299,11 @@ Public Class SqlSync
                 o = Source.SyncObjects(i)
                 If o.Type = ObjectType.View Then
                     ' xtype 'V' is a view.
-                    filter = "name='" & o.Name & "' AND xtype='V'"
+                    filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='V'"
 
                     'we get info from source
                     inf1 = SourceInfo.Select(filter)
+                    If inf1.Length = 0 Then Continue For
                     strico = inf1(0)("Text").ToString
 
                     'we get info from destination
@@ -331,10 +338,11 @@ Public Class SqlSync
             For i = 0 To Source.SyncObjects.Count - 1
                 o = Source.SyncObjects(i)
                 If o.Type = ObjectType.SProc Then
-                    filter = "name='" & o.Name & "' AND xtype='P'"
+                    filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='P'"
 
                     'we get info from source
                     inf1 = SourceInfo.Select(filter)
+                    If inf1.Length = 0 Then Continue For
                     strico = inf1(0)("Text").ToString
 
                     'we get info from destination
@@ -370,10 +378,11 @@ Public Class SqlSync
             For i = 0 To Source.SyncObjects.Count - 1
                 o = Source.SyncObjects(i)
                 If o.Type = ObjectType.Func Then
-                    filter = "name='" & o.Name & "' AND xtype='FN'"
+                    filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='FN'"
 
                     'we get info from source
                     inf1 = SourceInfo.Select(filter)
+                    If inf1.Length = 0 Then Continue For
                     strico = inf1(0)("Text").ToString
 
                     'we get info from destination
@@ -405,7 +414,7 @@ Public Class SqlSync
                 Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
             End If
         Catch
-
+            Throw
         End Try
     End Sub
 
@@ -424,7 +433,7 @@ Public Class SqlSync
                 Throw New SyncException(SyncExceptionType.DestinationsNotEnough)
             End If
         Catch
-
+            Throw
         End Try
     End Sub
 

@@ -21,6 +21,7 @@ Public Class SyncProblemCollection
     Public Overloads Function AddRange(ByVal value As SyncProblemCollection) As SyncProblemCollection
         Try
             MyBase.InnerList.AddRange(value)
+            Return value
         Catch
 
         End Try

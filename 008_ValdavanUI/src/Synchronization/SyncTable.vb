@@ -775,7 +775,8 @@ Namespace Synchronization
 				End If
 
 			Catch
-				' Discard all errors here
+				' The caller's loading stops here.
+				Throw
 			End Try
 		End Sub
 
