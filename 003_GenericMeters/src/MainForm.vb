@@ -30,19 +30,19 @@ Partial Public Class MainForm
             Dim cat As New PerformanceCounterCategory(counter.CategoryName, counter.MachineName)
             ' A category with instances lists counters only for a named instance, so the first
             ' instance's set stands for all of them.
-            Dim iname() = cat.GetInstanceNames()
+            Dim instanceNames() = cat.GetInstanceNames()
             Dim counters() As PerformanceCounter = Nothing
-            If iname.Length = 0 Then
+            If instanceNames.Length = 0 Then
                 counters = cat.GetCounters()
             Else
-                counters = cat.GetCounters(iname(0))
+                counters = cat.GetCounters(instanceNames(0))
             End If
 
             ' Sized to the counter count. Zero counters gives an empty array, because an upper
             ' bound of -1 means no elements.
             Dim counter_names(counters.Length - 1) As String
             Dim j As Integer
-            For j = 0 To counters.Length - 1 Step 1
+            For j = 0 To counters.Length - 1
                 counter_names(j) = counters(j).CounterName
             Next j
 
