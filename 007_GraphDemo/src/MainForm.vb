@@ -5,7 +5,7 @@ Partial Public Class MainForm
 		' The caption names the next click's action; the designer's "&Off" assumes the graph
 		' starts switched on.
 		IxtaTiaGraphGeneric4.SwitchedOn = Not IxtaTiaGraphGeneric4.SwitchedOn
-		If IxtaTiaGraphGeneric4.SwitchedOn = True Then
+		If IxtaTiaGraphGeneric4.SwitchedOn Then
 			switchButton.Text = "&Off"
 		Else
 			switchButton.Text = "&On"
@@ -16,7 +16,7 @@ Partial Public Class MainForm
 		' Same pattern, toggling Enabled instead; the designer's "&Disable" assumes it starts
 		' enabled.
 		IxtaTiaGraphGeneric2.Enabled = Not IxtaTiaGraphGeneric2.Enabled
-		If IxtaTiaGraphGeneric2.Enabled = True Then
+		If IxtaTiaGraphGeneric2.Enabled Then
 			enableButton.Text = "&Disable"
 		Else
 			enableButton.Text = "&Enable"
