@@ -40,14 +40,7 @@ namespace Sytazo.EasiNote.Communication
 
         public override void Initialize()
         {
-            try
-            {
-                ServiceManager.AppService.ApplicationReady += OnApplicationReady;
-            }
-            catch (Exception)
-            {
-                throw;
-            }
+            ServiceManager.AppService.ApplicationReady += OnApplicationReady;
         }
 
         private void OnApplicationReady(object sender, EventArgs eventArgs)
@@ -83,18 +76,16 @@ namespace Sytazo.EasiNote.Communication
 
         private static bool IsServerRunning()
         {
-            var isStarted = false;
             try
             {
                 // Any process with this name counts as the server. If the lookup throws, the
                 // server is treated as not running and a start is attempted.
-                isStarted = Process.GetProcessesByName(ServerName).Any();
+                return Process.GetProcessesByName(ServerName).Any();
             }
             catch (Exception)
             {
-                isStarted = false;
+                return false;
             }
-            return isStarted;
         }
 
         private static RunServerResult RunServer()
@@ -138,8 +129,8 @@ namespace Sytazo.EasiNote.Communication
         private static bool InitializeClient(ActionMessageClient actionMessageClient)
         {
             // Loopback address and fixed port; they must match what the server listens on.
-            var isConncted = actionMessageClient.Connect("127.0.0.1", 3123);
-            if (isConncted)
+            var isConnected = actionMessageClient.Connect("127.0.0.1", 3123);
+            if (isConnected)
             {
                 actionMessageClient.SendMessage(new AppHandshakeMessage
                 {
