@@ -8,6 +8,6 @@ namespace Sytazo.SEP.Foundation.CloudResource
         public const string UploadResource = "sep/resource/create";
         public const string DownloadResource = "sep/resource/download";
         public const string GetMetadata = "sep/category";
-        public const string GetResponseChapter = "sep/tree";
+        public const string GetResourceChapter = "sep/tree";
     }
 }

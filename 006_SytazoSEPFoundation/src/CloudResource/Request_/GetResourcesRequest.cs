@@ -118,7 +118,7 @@ namespace Sytazo.SEP.Foundation.CloudResource.Request_
         }
     }
 
-    [Reqeust(CloudResourceApis.GetResponseChapter, ReqeustType.Post, ApiPrefix = CloudResourceApis.Prefix)]
+    [Reqeust(CloudResourceApis.GetResourceChapter, ReqeustType.Post, ApiPrefix = CloudResourceApis.Prefix)]
     [DataContract]
     public class GetResourceChapterRequest : Common_.BasicPostRequest
     {
