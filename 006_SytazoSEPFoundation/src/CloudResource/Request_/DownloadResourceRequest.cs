@@ -5,7 +5,7 @@ namespace Sytazo.SEP.Foundation.CloudResource.Request_
 {
     [Reqeust(CloudResourceApis.DownloadResource, ReqeustType.Post, ApiPrefix = CloudResourceApis.Prefix)]
     [DataContract]
-    public class DownloadResourceRequest : Pipe.Http.Request.DownloadFileRequest
+    public class DownloadResourceRequest : DownloadFileRequest
     {
         /// <summary>
         /// 获取或设置资源编号
