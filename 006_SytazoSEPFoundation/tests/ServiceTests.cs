@@ -241,7 +241,7 @@ namespace Sytazo.SEP.Foundation.Tests
             Assert.Equal("my lesson", File.ReadAllText("back.txt"));
 
             var missing = cloud.DownloadResource(new DownloadResourceRequest("none", ResourceType.Document) { SavePath = Path.GetFullPath("none.txt") });
-            Assert.Equal(ResponseCode.NotFound, ((BasicResponse)missing).StatusCode);
+            Assert.Equal(ResponseCode.NotFound, missing.StatusCode);
             Assert.False(File.Exists("none.txt"));
         }
     }
