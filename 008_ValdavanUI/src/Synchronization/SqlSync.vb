@@ -139,7 +139,7 @@ Public Class SqlSync
         Try
             Dim i As Integer
             Dim o As SyncObject
-            Dim inf1(), inf2() As DataRow
+            Dim sourceRows(), destinationRows() As DataRow
             Dim Filter As String
 
             For i = 0 To Source.SyncObjects.Count - 1
@@ -153,10 +153,10 @@ Public Class SqlSync
                     ' same name is not taken for the table.
                     Filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='U'"
 
-                    inf1 = SourceInfo.Select(Filter)
-                    inf2 = DestinationInfo.Select(Filter)
+                    sourceRows = SourceInfo.Select(Filter)
+                    destinationRows = DestinationInfo.Select(Filter)
 
-                    If inf2.Length > 0 Then
+                    If destinationRows.Length > 0 Then
                         'validate table
                         ValidateTable(o.Name, Dest)
                     Else
@@ -181,44 +181,44 @@ Public Class SqlSync
             Dim tname As String
             tname = o.Name
 
-            Dim sinf() As DataRow
-            Dim dinf() As DataRow
+            Dim sourceRows() As DataRow
+            Dim destinationRows() As DataRow
             Dim filter As String
             ' ParentName selects the triggers that belong to this table.
             filter = "ParentName='" & tname.Replace("'", "''") & "' AND xtype='TR'"
-            sinf = SourceInfo.Select(filter)
-            dinf = DestinationInfo.Select(filter)
+            sourceRows = SourceInfo.Select(filter)
+            destinationRows = DestinationInfo.Select(filter)
 
-            Dim gasit As Boolean
+            Dim found As Boolean
             Dim i As Integer
-            Dim strico, strico2 As String
-            Dim drs1, drs2 As DataRow
+            Dim sourceText, triggerName As String
+            Dim sourceRow, destinationRow As DataRow
 
-            For Each drs1 In sinf
-                strico2 = drs1("Name").ToString
-                strico = drs1("Text").ToString
-                gasit = False
-                For i = 0 To dinf.Length - 1
-                    If String.Compare(dinf(i)("Name").ToString, strico2, True) = 0 Then
-                        gasit = True
+            For Each sourceRow In sourceRows
+                triggerName = sourceRow("Name").ToString
+                sourceText = sourceRow("Text").ToString
+                found = False
+                For i = 0 To destinationRows.Length - 1
+                    If String.Compare(destinationRows(i)("Name").ToString, triggerName, True) = 0 Then
+                        found = True
                         Exit For
                     End If
                 Next
-                ' After Exit For, i still points at the matching row, so dinf(i) is that trigger.
-                If gasit Then
-                    drs2 = dinf(i)
+                ' After Exit For, i still points at the matching row, so destinationRows(i) is that trigger.
+                If found Then
+                    destinationRow = destinationRows(i)
                     ' The empty Then branch means the trigger is identical; only the Else adds a
                     ' problem.
-                    If String.Compare(strico, drs2("Text").ToString, True) = 0 AndAlso _
-                       Convert.ToInt32(drs1("DeleteTrigger")) = Convert.ToInt32(drs2("DeleteTrigger")) AndAlso _
-                       Convert.ToInt32(drs1("InsertTrigger")) = Convert.ToInt32(drs2("InsertTrigger")) AndAlso _
-                       Convert.ToInt32(drs1("UpdateTrigger")) = Convert.ToInt32(drs2("UpdateTrigger")) Then
+                    If String.Compare(sourceText, destinationRow("Text").ToString, True) = 0 AndAlso _
+                       Convert.ToInt32(sourceRow("DeleteTrigger")) = Convert.ToInt32(destinationRow("DeleteTrigger")) AndAlso _
+                       Convert.ToInt32(sourceRow("InsertTrigger")) = Convert.ToInt32(destinationRow("InsertTrigger")) AndAlso _
+                       Convert.ToInt32(sourceRow("UpdateTrigger")) = Convert.ToInt32(destinationRow("UpdateTrigger")) Then
                     Else
-                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Trigger_Different, strico))
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Trigger_Different, sourceText))
                         Return
                     End If
                 Else
-                    Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Trigger_Not_Found, strico))
+                    Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Trigger_Not_Found, sourceText))
                     Return
                 End If
             Next
@@ -291,8 +291,8 @@ Public Class SqlSync
         Try
             Dim i As Integer
             Dim o As SyncObject
-            Dim inf1(), inf2() As DataRow
-            Dim strico As String
+            Dim sourceRows(), destinationRows() As DataRow
+            Dim sourceText As String
             Dim filter As String
 
             For i = 0 To Source.SyncObjects.Count - 1
@@ -302,20 +302,20 @@ Public Class SqlSync
                     filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='V'"
 
                     'we get info from source
-                    inf1 = SourceInfo.Select(filter)
-                    If inf1.Length = 0 Then Continue For
-                    strico = inf1(0)("Text").ToString
+                    sourceRows = SourceInfo.Select(filter)
+                    If sourceRows.Length = 0 Then Continue For
+                    sourceText = sourceRows(0)("Text").ToString
 
                     'we get info from destination
-                    inf2 = DestinationInfo.Select(filter)
+                    destinationRows = DestinationInfo.Select(filter)
 
-                    If inf2.Length > 0 Then
-                        If String.Compare(strico, inf2(0)("Text").ToString, True) = 0 Then
+                    If destinationRows.Length > 0 Then
+                        If String.Compare(sourceText, destinationRows(0)("Text").ToString, True) = 0 Then
                         Else
-                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, strico))
+                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, sourceText))
                         End If
                     Else
-                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, strico))
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, sourceText))
                     End If
                 End If
             Next
@@ -331,8 +331,8 @@ Public Class SqlSync
         Try
             Dim i As Integer
             Dim o As SyncObject
-            Dim inf1(), inf2() As DataRow
-            Dim strico As String
+            Dim sourceRows(), destinationRows() As DataRow
+            Dim sourceText As String
             Dim filter As String
 
             For i = 0 To Source.SyncObjects.Count - 1
@@ -341,20 +341,20 @@ Public Class SqlSync
                     filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='P'"
 
                     'we get info from source
-                    inf1 = SourceInfo.Select(filter)
-                    If inf1.Length = 0 Then Continue For
-                    strico = inf1(0)("Text").ToString
+                    sourceRows = SourceInfo.Select(filter)
+                    If sourceRows.Length = 0 Then Continue For
+                    sourceText = sourceRows(0)("Text").ToString
 
                     'we get info from destination
-                    inf2 = DestinationInfo.Select(filter)
+                    destinationRows = DestinationInfo.Select(filter)
 
-                    If inf2.Length > 0 Then
-                        If String.Compare(strico, inf2(0)("Text").ToString, True) = 0 Then
+                    If destinationRows.Length > 0 Then
+                        If String.Compare(sourceText, destinationRows(0)("Text").ToString, True) = 0 Then
                         Else
-                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, strico))
+                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, sourceText))
                         End If
                     Else
-                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, strico))
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, sourceText))
                     End If
                 End If
             Next
@@ -371,8 +371,8 @@ Public Class SqlSync
         Try
             Dim i As Integer
             Dim o As SyncObject
-            Dim inf1(), inf2() As DataRow
-            Dim strico As String
+            Dim sourceRows(), destinationRows() As DataRow
+            Dim sourceText As String
             Dim filter As String
 
             For i = 0 To Source.SyncObjects.Count - 1
@@ -381,20 +381,20 @@ Public Class SqlSync
                     filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='FN'"
 
                     'we get info from source
-                    inf1 = SourceInfo.Select(filter)
-                    If inf1.Length = 0 Then Continue For
-                    strico = inf1(0)("Text").ToString
+                    sourceRows = SourceInfo.Select(filter)
+                    If sourceRows.Length = 0 Then Continue For
+                    sourceText = sourceRows(0)("Text").ToString
 
                     'we get info from destination
-                    inf2 = DestinationInfo.Select(filter)
+                    destinationRows = DestinationInfo.Select(filter)
 
-                    If inf2.Length > 0 Then
-                        If String.Compare(strico, inf2(0)("Text").ToString, True) = 0 Then
+                    If destinationRows.Length > 0 Then
+                        If String.Compare(sourceText, destinationRows(0)("Text").ToString, True) = 0 Then
                         Else
-                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, strico))
+                            Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Different, sourceText))
                         End If
                     Else
-                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, strico))
+                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, sourceText))
                     End If
                 End If
             Next
