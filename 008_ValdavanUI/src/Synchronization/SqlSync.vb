@@ -14,14 +14,14 @@ Public Class SqlSync
     Private Problems As SyncProblemCollection
 
     ''' <summary>
-    ''' SourceInfo holds the first table of the source database info. DestinationInfo and CrtDst are
-    ''' replaced for each destination, and CrtObj for each table. ValidateTableError gets only event
+    ''' SourceInfo holds the first table of the source database info. DestinationInfo and CurrentDestination are
+    ''' replaced for each destination, and CurrentObject for each table. ValidateTableError gets only event
     ''' args, so these fields tell it which destination and object an error belongs to.
     ''' </summary>
     Private SourceInfo As DataTable
     Private DestinationInfo As DataTable
-    Private CrtObj As SyncObject
-    Private CrtDst As SyncDestination
+    Private CurrentObject As SyncObject
+    Private CurrentDestination As SyncDestination
 
     Public Sub New(ByVal Source As SyncSource, ByVal Destinations As SyncDestinationCollection)
         Try
@@ -104,8 +104,8 @@ Public Class SqlSync
             ' All destinations share one Problems collection, and each problem records its own
             ' destination.
             For Each dst In Destinations
-                ' Must be set before ValidateTables, because table errors read CrtDst.
-                CrtDst = dst
+                ' Must be set before ValidateTables, because table errors read CurrentDestination.
+                CurrentDestination = dst
 
                 'get global info for destination
                 DestinationInfo = dst.Connection.DBHelper.GetDatabaseInfo(dst.Database).Tables(0)
@@ -147,7 +147,7 @@ Public Class SqlSync
                 If o.Type = ObjectType.Table Then
                     ' Set before ValidateTable so that errors raised through the event are
                     ' attributed to this table.
-                    CrtObj = o
+                    CurrentObject = o
 
                     ' xtype 'U' limits the match to user tables, so a view or procedure with the
                     ' same name is not taken for the table.
@@ -270,13 +270,13 @@ Public Class SqlSync
     End Sub
 
     ''' <summary>
-    ''' Relies on CrtDst and CrtObj because the args carry neither. They describe the right table
+    ''' Relies on CurrentDestination and CurrentObject because the args carry neither. They describe the right table
     ''' only while ValidateTables is on it. SyncTable reuses one args object for every error of a
     ''' kind, so each problem keeps a copy.
     ''' </summary>
     Friend Sub ValidateTableError(ByVal sender As Object, ByVal e As TableValidationErrorArgs)
         Try
-            Problems.Add(New SyncProblem(CrtDst, CrtObj, e.Type, New TableValidationErrorArgs(e.Type, e.Name, e.Expected, e.Actual)))
+            Problems.Add(New SyncProblem(CurrentDestination, CurrentObject, e.Type, New TableValidationErrorArgs(e.Type, e.Name, e.Expected, e.Actual)))
         Catch
 
         End Try
