@@ -410,7 +410,7 @@ Public Class SqlSync
         Try
             CheckValidate()
 
-            If Validated = False Then
+            If Not Validated Then
                 Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
             End If
         Catch
