@@ -38,15 +38,11 @@ Public Class SqlSync
     ''' </summary>
     Public ReadOnly Property SyncProblems() As SyncProblemCollection
         Get
-            Try
-                If Validated Then
-                    Return Problems
-                Else
-                    Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
-                End If
-            Catch
-                Throw
-            End Try
+            If Validated Then
+                Return Problems
+            Else
+                Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
+            End If
         End Get
     End Property
 
@@ -136,39 +132,35 @@ Public Class SqlSync
     ''' ValidateTable.
     ''' </summary>
     Friend Sub ValidateTables(ByVal Dest As SyncDestination)
-        Try
-            Dim i As Integer
-            Dim o As SyncObject
-            Dim sourceRows(), destinationRows() As DataRow
-            Dim Filter As String
+        Dim i As Integer
+        Dim o As SyncObject
+        Dim sourceRows(), destinationRows() As DataRow
+        Dim Filter As String
 
-            For i = 0 To Source.SyncObjects.Count - 1
-                o = Source.SyncObjects(i)
-                If o.Type = ObjectType.Table Then
-                    ' Set before ValidateTable so that errors raised through the event are
-                    ' attributed to this table.
-                    CurrentObject = o
+        For i = 0 To Source.SyncObjects.Count - 1
+            o = Source.SyncObjects(i)
+            If o.Type = ObjectType.Table Then
+                ' Set before ValidateTable so that errors raised through the event are
+                ' attributed to this table.
+                CurrentObject = o
 
-                    ' xtype 'U' limits the match to user tables, so a view or procedure with the
-                    ' same name is not taken for the table.
-                    Filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='U'"
+                ' xtype 'U' limits the match to user tables, so a view or procedure with the
+                ' same name is not taken for the table.
+                Filter = "name='" & o.Name.Replace("'", "''") & "' AND xtype='U'"
 
-                    sourceRows = SourceInfo.Select(Filter)
-                    destinationRows = DestinationInfo.Select(Filter)
+                sourceRows = SourceInfo.Select(Filter)
+                destinationRows = DestinationInfo.Select(Filter)
 
-                    If destinationRows.Length > 0 Then
-                        'validate table
-                        ValidateTable(o.Name, Dest)
-                    Else
-                        ' Args is a SyncTable built from the source, describing the table the
-                        ' destination lacks.
-                        Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, CreateTableInfo(o.Name, Me.Source.Connection, SourceInfo)))
-                    End If
+                If destinationRows.Length > 0 Then
+                    'validate table
+                    ValidateTable(o.Name, Dest)
+                Else
+                    ' Args is a SyncTable built from the source, describing the table the
+                    ' destination lacks.
+                    Problems.Add(New SyncProblem(Dest, o, SyncProblemType.Object_Not_Found, CreateTableInfo(o.Name, Me.Source.Connection, SourceInfo)))
                 End If
-            Next
-        Catch
-            Throw
-        End Try
+            End If
+        Next
     End Sub
 
     ''' <summary>
@@ -234,19 +226,15 @@ Public Class SqlSync
     ''' becomes 'a''b'.
     ''' </summary>
     Friend Function CreateTableInfo(ByVal TableName As String, ByVal connection As ConnectionInfo, ByVal additionalInfo As DataTable) As SyncTable
-        Try
-            Dim Query As String
-            Dim ds As DataSet
-            Query = "EXEC SP_HELP '" & Replace(TableName, "'", "''") & "'"
-            ds = connection.DBHelper.GetQuery(Query)
+        Dim Query As String
+        Dim ds As DataSet
+        Query = "EXEC SP_HELP '" & Replace(TableName, "'", "''") & "'"
+        ds = connection.DBHelper.GetQuery(Query)
 
-            'add additional info
-            ds.Tables.Add(additionalInfo.Copy)
+        'add additional info
+        ds.Tables.Add(additionalInfo.Copy)
 
-            Return New SyncTable(ds)
-        Catch
-            Throw
-        End Try
+        Return New SyncTable(ds)
     End Function
 
     ''' <summary>
@@ -254,19 +242,15 @@ Public Class SqlSync
     ''' arrives through ValidationError.
     ''' </summary>
     Friend Sub ValidateTable(ByVal TableName As String, ByVal Dest As SyncDestination)
-        Try
-            Dim stbl1, stbl2 As SyncTable
+        Dim stbl1, stbl2 As SyncTable
 
-            stbl1 = CreateTableInfo(TableName, Source.Connection, SourceInfo)
-            stbl2 = CreateTableInfo(TableName, Dest.Connection, DestinationInfo)
+        stbl1 = CreateTableInfo(TableName, Source.Connection, SourceInfo)
+        stbl2 = CreateTableInfo(TableName, Dest.Connection, DestinationInfo)
 
-            ' The handler is attached before Validate so that no error event is missed.
-            AddHandler stbl1.ValidationError, AddressOf ValidateTableError
+        ' The handler is attached before Validate so that no error event is missed.
+        AddHandler stbl1.ValidationError, AddressOf ValidateTableError
 
-            stbl1.Validate(stbl2)
-        Catch
-            Throw
-        End Try
+        stbl1.Validate(stbl2)
     End Sub
 
     ''' <summary>
@@ -407,34 +391,26 @@ Public Class SqlSync
     ''' Synchronize needs the same preconditions as Validate, plus a completed Validate.
     ''' </summary>
     Protected Sub CheckSynchronize()
-        Try
-            CheckValidate()
+        CheckValidate()
 
-            If Not Validated Then
-                Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
-            End If
-        Catch
-            Throw
-        End Try
+        If Not Validated Then
+            Throw New SyncException(SyncExceptionType.ShouldValidateFirst)
+        End If
     End Sub
 
     ''' <summary>
     ''' Requires a source and at least one destination.
     ''' </summary>
     Protected Sub CheckValidate()
-        Try
-            If Source Is Nothing Then
-                Throw New SyncException(SyncExceptionType.SourceIsNull)
-            End If
-            If Destinations Is Nothing Then
-                Throw New SyncException(SyncExceptionType.DestinationsIsNull)
-            End If
-            If Destinations.Count = 0 Then
-                Throw New SyncException(SyncExceptionType.DestinationsNotEnough)
-            End If
-        Catch
-            Throw
-        End Try
+        If Source Is Nothing Then
+            Throw New SyncException(SyncExceptionType.SourceIsNull)
+        End If
+        If Destinations Is Nothing Then
+            Throw New SyncException(SyncExceptionType.DestinationsIsNull)
+        End If
+        If Destinations.Count = 0 Then
+            Throw New SyncException(SyncExceptionType.DestinationsNotEnough)
+        End If
     End Sub
 
 End Class
