@@ -242,15 +242,15 @@ Public Class SqlSync
     ''' arrives through ValidationError.
     ''' </summary>
     Friend Sub ValidateTable(ByVal TableName As String, ByVal Dest As SyncDestination)
-        Dim stbl1, stbl2 As SyncTable
+        Dim sourceTable, destinationTable As SyncTable
 
-        stbl1 = CreateTableInfo(TableName, Source.Connection, SourceInfo)
-        stbl2 = CreateTableInfo(TableName, Dest.Connection, DestinationInfo)
+        sourceTable = CreateTableInfo(TableName, Source.Connection, SourceInfo)
+        destinationTable = CreateTableInfo(TableName, Dest.Connection, DestinationInfo)
 
         ' The handler is attached before Validate so that no error event is missed.
-        AddHandler stbl1.ValidationError, AddressOf ValidateTableError
+        AddHandler sourceTable.ValidationError, AddressOf ValidateTableError
 
-        stbl1.Validate(stbl2)
+        sourceTable.Validate(destinationTable)
     End Sub
 
     ''' <summary>
