@@ -6,10 +6,6 @@ Public Class SyncException
 	''' </summary>
 	Public Sub New(ByVal type As SyncExceptionType)
 		MyBase.New(Resource.Item(type.ToString))
-		Try
-
-		Catch
-		End Try
 	End Sub
 
 End Class

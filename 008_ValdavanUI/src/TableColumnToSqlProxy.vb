@@ -14,10 +14,6 @@ Public Class TableColumnToSqlProxy
 #Region " Constructor "
 	Friend Sub New(ByVal problem As SyncProblem)
 		MyBase.New(problem)
-		Try
-
-		Catch
-		End Try
 	End Sub
 #End Region
 

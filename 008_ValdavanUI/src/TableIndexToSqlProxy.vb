@@ -13,10 +13,6 @@ Public Class TableIndexToSqlProxy
 #Region " Constructor "
 	Friend Sub New(ByVal problem As SyncProblem)
 		MyBase.New(problem)
-		Try
-
-		Catch
-		End Try
 	End Sub
 #End Region
 

@@ -10,10 +10,6 @@ Public Class TableRelationshipToSqlProxy
 #Region " Constructor "
 	Friend Sub New(ByVal problem As SyncProblem)
 		MyBase.New(problem)
-		Try
-
-		Catch
-		End Try
 	End Sub
 #End Region
 

@@ -7,10 +7,6 @@ Public Class TableToSqlProxy
 #Region " Constructor "
 	Friend Sub New(ByVal problem As SyncProblem)
 		MyBase.New(problem)
-		Try
-
-		Catch
-		End Try
 	End Sub
 #End Region
 

@@ -11,10 +11,6 @@ Public Class TableTriggerToSqlProxy
 #Region " Constructor "
 	Friend Sub New(ByVal problem As SyncProblem)
 		MyBase.New(problem)
-		Try
-
-		Catch
-		End Try
 	End Sub
 #End Region
 

@@ -5,10 +5,6 @@ Public Class ViewToSqlProxy
 
 	Friend Sub New(ByVal problem As SyncProblem)
 		MyBase.New(problem)
-		Try
-
-		Catch
-		End Try
 	End Sub
 
 	''' <summary>

@@ -16,10 +16,6 @@ Namespace Synchronization
 		''' Leaves Type at the zero enum value, the other fields Nothing and False.
 		''' </summary>
 		Public Sub New()
-			Try
-
-			Catch
-			End Try
 		End Sub
 
 		Public Sub New(ByVal Type As SyncProblemType, ByVal Name As String, ByVal Expected As Object, ByVal Actual As Object)
