@@ -56,8 +56,8 @@ Public Class TableColumnToSqlProxy
 				sb.AppendFormat("DEFAULT {0} ", expected.DefaultValue)
 			End If
 			If Not IsNothing(expected.Identity) Then
-				sb.AppendFormat("IDENTITY({0},{1}) ", CType(expected.Identity, SyncColumn.SyncIdentity).Seed, CType(expected.Identity, SyncColumn.SyncIdentity).Increment)
-				If CType(expected.Identity, SyncColumn.SyncIdentity).NotForReplication = 1 Then
+				sb.AppendFormat("IDENTITY({0},{1}) ", expected.Identity.Seed, expected.Identity.Increment)
+				If expected.Identity.NotForReplication = 1 Then
 					sb.Append("NOT FOR REPLICATION ")
 				End If
 			End If
