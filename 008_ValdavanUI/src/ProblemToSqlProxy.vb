@@ -16,36 +16,36 @@ Public MustInherit Class ProblemToSqlProxy
 	''' the caller gets Nothing.
 	''' </summary>
 	Public Shared Function Create(ByVal problem As SyncProblem) As ProblemToSqlProxy
-		Dim tsp As ProblemToSqlProxy
+		Dim proxy As ProblemToSqlProxy
 		Try
 			If problem.Type = SyncProblemType.Object_Different OrElse _
 				problem.Type = SyncProblemType.Object_Not_Found Then
 
 				Select Case problem.SyncObject.Type
-						Case ObjectType.Func : tsp = New FuncToSqlProxy(problem)
-						Case ObjectType.SProc : tsp = New SProcToSqlProxy(problem)
-						Case ObjectType.View : tsp = New ViewToSqlProxy(problem)
-						Case ObjectType.Table : tsp = New TableToSqlProxy(problem)
+						Case ObjectType.Func : proxy = New FuncToSqlProxy(problem)
+						Case ObjectType.SProc : proxy = New SProcToSqlProxy(problem)
+						Case ObjectType.View : proxy = New ViewToSqlProxy(problem)
+						Case ObjectType.Table : proxy = New TableToSqlProxy(problem)
 						Case Else : Throw New SyncException(SyncExceptionType.UnknownProblemType)
 				End Select
 			Else
 				Select Case problem.Type
 					Case SyncProblemType.Column_Not_Found, _
-							SyncProblemType.Column_Different : tsp = New TableColumnToSqlProxy(problem)
+							SyncProblemType.Column_Different : proxy = New TableColumnToSqlProxy(problem)
 					Case SyncProblemType.Constraint_Not_Found, _
-							SyncProblemType.Constraint_Different : tsp = New TableConstraintToSqlProxy(problem)
+							SyncProblemType.Constraint_Different : proxy = New TableConstraintToSqlProxy(problem)
 					Case SyncProblemType.Index_Not_Found, _
-							SyncProblemType.Index_Different : tsp = New TableIndexToSqlProxy(problem)
+							SyncProblemType.Index_Different : proxy = New TableIndexToSqlProxy(problem)
 					Case SyncProblemType.Relationship_Not_Found, _
-							SyncProblemType.Relationship_Different : tsp = New TableRelationshipToSqlProxy(problem)
+							SyncProblemType.Relationship_Different : proxy = New TableRelationshipToSqlProxy(problem)
 					Case SyncProblemType.Trigger_Not_Found, _
-							SyncProblemType.Trigger_Different : tsp = New TableTriggerToSqlProxy(problem)
+							SyncProblemType.Trigger_Different : proxy = New TableTriggerToSqlProxy(problem)
 					Case Else : Throw New SyncException(SyncExceptionType.UnknownProblemType)
 				End Select
 			End If
 		Catch
 		End Try
-		Return tsp
+		Return proxy
 	End Function
 
 	Protected Sub New(ByVal problem As SyncProblem)
