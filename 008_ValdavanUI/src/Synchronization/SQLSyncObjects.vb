@@ -333,7 +333,7 @@ Namespace Synchronization
         Private Sub ParseConstraintType(ByVal s As String, ByVal Columns As SyncColumnCollection)
             Try
                 Dim i As Integer
-                Dim colon As String
+                Dim columnName As String
                 If s.StartsWith("CHECK") Then
                     Me.Type = SyncConstraintType.Check
                     i = s.IndexOf("on column")
@@ -341,8 +341,8 @@ Namespace Synchronization
                         ' "on column" is 9 characters, so skipping it leaves the column name. For
                         ' example, "CHECK on column Qty" gives "Qty" after spaces are trimmed.
                         i += 9
-                        colon = s.Substring(i).Trim(CType(" ", Char))
-                        Me.Column = Columns.Find(colon)
+                        columnName = s.Substring(i).Trim(CType(" ", Char))
+                        Me.Column = Columns.Find(columnName)
                         Me.TableCheck = False
                         Return
                     Else
@@ -356,8 +356,8 @@ Namespace Synchronization
                     i = s.IndexOf("on column")
                     If i <> -1 Then
                         i += 9
-                        colon = s.Substring(i).Trim(CType(" ", Char))
-                        Me.Column = Columns.Find(colon)
+                        columnName = s.Substring(i).Trim(CType(" ", Char))
+                        Me.Column = Columns.Find(columnName)
                         ' This writes the constraint's expression onto the shared column object.
                         ' It depends on Expression being assigned before ParseConstraintType runs
                         ' in the constructor.
