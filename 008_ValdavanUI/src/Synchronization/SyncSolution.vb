@@ -19,8 +19,8 @@ Namespace Synchronization
 			Try
 				Dim types As System.Array
 				Dim count As Integer
-				Dim ptr As Type = GetType(SyncSolutionType)
-				types = System.Enum.GetValues(ptr)
+				Dim enumType As Type = GetType(SyncSolutionType)
+				types = System.Enum.GetValues(enumType)
 
 				count = types.Length
 				ReDim SolutionSeed(count)

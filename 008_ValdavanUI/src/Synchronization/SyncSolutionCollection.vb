@@ -59,8 +59,8 @@ Namespace Synchronization
 			Try
 				' Any seeded instance yields the element type SyncSolution; if the lookup returns
 				' Nothing, the Catch makes ToArray return Nothing.
-				Dim ptr As Type = SyncSolution.GetSolution(SyncSolutionType.Alter).GetType()
-				Return CType(InnerList.ToArray(ptr), SyncSolution())
+				Dim elementType As Type = SyncSolution.GetSolution(SyncSolutionType.Alter).GetType()
+				Return CType(InnerList.ToArray(elementType), SyncSolution())
 			Catch
 			End Try
 		End Function
