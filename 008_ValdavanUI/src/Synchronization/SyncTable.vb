@@ -455,12 +455,12 @@ Namespace Synchronization
 				Dim infoName As String
 				Dim infoRow As DataRow
 				Dim infoRows As DataRowCollection = TableInfo.Tables(index).Rows
-				Dim index1 As Integer
+				Dim rowIndex As Integer
 
 				' Handle Foreign keys which also span two lines
-				For index1 = 0 To infoRows.Count - 1
+				For rowIndex = 0 To infoRows.Count - 1
 
-					infoRow = infoRows.Item(index1)
+					infoRow = infoRows.Item(rowIndex)
 					infoColumn = infoRow(1).ToString
 					infoName = infoRow(0).ToString
 					infoCheck = infoRow(6).ToString
@@ -468,12 +468,12 @@ Namespace Synchronization
 					' The StartsWith match is case-sensitive.
 					If infoName.StartsWith("FOREIGN KEY") Then
 						' The partner row's 7th column is passed along with the first row's data.
-						Me.TableConstraints.Add(New SyncConstraint(infoColumn, infoCheck, Me.TableColumns, infoRows.Item(index1 + 1).Item(6).ToString))
+						Me.TableConstraints.Add(New SyncConstraint(infoColumn, infoCheck, Me.TableColumns, infoRows.Item(rowIndex + 1).Item(6).ToString))
 						' Skips the partner row, and Next then moves past it, so both rows of a
 						' foreign key are used up. A FOREIGN KEY row in last position has no
 						' partner; the access fails and the remaining constraints and the cursor
 						' advance are skipped.
-						index1 += 1
+						rowIndex += 1
 					Else
 						Me.TableConstraints.Add(New SyncConstraint(infoColumn, infoName, infoCheck, Me.TableColumns))
 					End If
