@@ -451,8 +451,8 @@ Namespace Synchronization
 				End If
 
 				Dim infoCheck As String
-				Dim infoColumn As String
-				Dim infoName As String
+				Dim constraintName As String
+				Dim constraintType As String
 				Dim infoRow As DataRow
 				Dim infoRows As DataRowCollection = TableInfo.Tables(index).Rows
 				Dim rowIndex As Integer
@@ -461,21 +461,21 @@ Namespace Synchronization
 				For rowIndex = 0 To infoRows.Count - 1
 
 					infoRow = infoRows.Item(rowIndex)
-					infoColumn = infoRow(1).ToString
-					infoName = infoRow(0).ToString
+					constraintName = infoRow(1).ToString
+					constraintType = infoRow(0).ToString
 					infoCheck = infoRow(6).ToString
 
 					' The StartsWith match is case-sensitive.
-					If infoName.StartsWith("FOREIGN KEY") Then
+					If constraintType.StartsWith("FOREIGN KEY") Then
 						' The partner row's 7th column is passed along with the first row's data.
-						Me.TableConstraints.Add(New SyncConstraint(infoColumn, infoCheck, Me.TableColumns, infoRows.Item(rowIndex + 1).Item(6).ToString))
+						Me.TableConstraints.Add(New SyncConstraint(constraintName, infoCheck, Me.TableColumns, infoRows.Item(rowIndex + 1).Item(6).ToString))
 						' Skips the partner row, and Next then moves past it, so both rows of a
 						' foreign key are used up. A FOREIGN KEY row in last position has no
 						' partner; the access fails and the remaining constraints and the cursor
 						' advance are skipped.
 						rowIndex += 1
 					Else
-						Me.TableConstraints.Add(New SyncConstraint(infoColumn, infoName, infoCheck, Me.TableColumns))
+						Me.TableConstraints.Add(New SyncConstraint(constraintName, constraintType, infoCheck, Me.TableColumns))
 					End If
 
 				Next
