@@ -414,16 +414,16 @@ Namespace Synchronization
 				End If
 
 				Dim infoRow As DataRow
-				Dim keyName, columnID, columnNames As String
-				Dim infoColumn() As SyncColumn
+				Dim indexName, indexDescription, columnNames As String
+				Dim keyColumns() As SyncColumn
 
 				For Each infoRow In TableInfo.Tables(index).Rows
-					keyName = infoRow(0).ToString
-					columnID = infoRow(1).ToString
+					indexName = infoRow(0).ToString
+					indexDescription = infoRow(1).ToString
 					columnNames = infoRow(2).ToString
 					' Resolves the index's columns against the already loaded TableColumns.
-					infoColumn = TableColumns.FindAll(columnNames)
-					TableIndexes.Add(New SyncIndex(keyName, columnID, infoColumn))
+					keyColumns = TableColumns.FindAll(columnNames)
+					TableIndexes.Add(New SyncIndex(indexName, indexDescription, keyColumns))
 				Next
 				index += 1
 
