@@ -64,9 +64,9 @@ Public MustInherit Class ProblemToSqlProxy
 	Protected Function CreateToAlter(ByVal s As String) As String
 		Dim result As String
 		Try
-			Dim temp As String = s.Trim()
-			If String.Compare(temp, 0, "Create", 0, 6, True) = 0 Then
-				result = "Alter" & temp.Substring(6)
+			Dim trimmed As String = s.Trim()
+			If String.Compare(trimmed, 0, "Create", 0, 6, True) = 0 Then
+				result = "Alter" & trimmed.Substring(6)
 			End If
 		Catch
 		End Try
