@@ -63,8 +63,8 @@ Public Class TreeClass
                             ' Appending "" keeps the text a String even if the cell is DBNull.
                             .Text = row.Item("name").ToString & ""
                             .Tag = "Database"
-                            .ImageIndex = 2
-                            .SelectedImageIndex = 2
+                            .ImageIndex = ImageType.Database
+                            .SelectedImageIndex = ImageType.Database
 
                         End With
                         RaiseEvent AddNode(Nothing, Nothing, parentBaseNode)
@@ -96,8 +96,8 @@ Public Class TreeClass
                     ' children loaded here.
                     tn2 = New TreeNode("Logins")
                     tn2.Tag = "Logins"
-                    tn2.ImageIndex = 10
-                    tn2.SelectedImageIndex = 10
+                    tn2.ImageIndex = ImageType.Login
+                    tn2.SelectedImageIndex = ImageType.Login
                     RaiseEvent AddNode(Nothing, Nothing, tn2)
 
                 End With
@@ -136,46 +136,46 @@ Public Class TreeClass
 
 
                     ParentBaseNode.Tag = "table"
-                    ParentBaseNode.ImageIndex = 3
-                    ParentBaseNode.SelectedImageIndex = 3
+                    ParentBaseNode.ImageIndex = ImageType.Table
+                    ParentBaseNode.SelectedImageIndex = ImageType.Table
 
                 Case "views"
                     ds = Conn.DBHelper.GetViews(DatabaseName)
 
                     ParentBaseNode.Tag = "view"
-                    ParentBaseNode.ImageIndex = 5
-                    ParentBaseNode.SelectedImageIndex = 5
+                    ParentBaseNode.ImageIndex = ImageType.View
+                    ParentBaseNode.SelectedImageIndex = ImageType.View
 
                 Case "stored procedures"
                     ds = Conn.DBHelper.GetStoredProcedures(DatabaseName)
 
                     ParentBaseNode.Tag = "sp"
-                    ParentBaseNode.ImageIndex = 4
-                    ParentBaseNode.SelectedImageIndex = 4
+                    ParentBaseNode.ImageIndex = ImageType.StoredProcedure
+                    ParentBaseNode.SelectedImageIndex = ImageType.StoredProcedure
 
                 Case "functions"
                     ds = Conn.DBHelper.GetFunctions(DatabaseName)
 
 
                     ParentBaseNode.Tag = "fn"
-                    ParentBaseNode.ImageIndex = 8
-                    ParentBaseNode.SelectedImageIndex = 8
+                    ParentBaseNode.ImageIndex = ImageType.UserFunction
+                    ParentBaseNode.SelectedImageIndex = ImageType.UserFunction
 
                 Case "users"
                     ParentBaseNode.Tag = "users"
-                    ParentBaseNode.ImageIndex = 7
-                    ParentBaseNode.SelectedImageIndex = 7
+                    ParentBaseNode.ImageIndex = ImageType.User
+                    ParentBaseNode.SelectedImageIndex = ImageType.User
 
                 Case "roles"
 
                     ParentBaseNode.Tag = "roles"
-                    ParentBaseNode.ImageIndex = 9
-                    ParentBaseNode.SelectedImageIndex = 9
+                    ParentBaseNode.ImageIndex = ImageType.Role
+                    ParentBaseNode.SelectedImageIndex = ImageType.Role
 
                 Case "logins"
                     ParentBaseNode.Tag = "logins"
-                    ParentBaseNode.ImageIndex = 10
-                    ParentBaseNode.SelectedImageIndex = 10
+                    ParentBaseNode.ImageIndex = ImageType.Login
+                    ParentBaseNode.SelectedImageIndex = ImageType.Login
 
             End Select
             RaiseEvent AddNode(CurrentNode, ParentBaseNode, Nothing)
@@ -194,23 +194,23 @@ Public Class TreeClass
                             Select Case WhichOne.ToLower
 
                                 Case "tables"
-                                    .ImageIndex = 3
-                                    .SelectedImageIndex = 3
+                                    .ImageIndex = ImageType.Table
+                                    .SelectedImageIndex = ImageType.Table
 
 
                                 Case "stored procedures"
-                                    .ImageIndex = 4
-                                    .SelectedImageIndex = 4
+                                    .ImageIndex = ImageType.StoredProcedure
+                                    .SelectedImageIndex = ImageType.StoredProcedure
 
 
                                 Case "views"
-                                    .ImageIndex = 5
-                                    .SelectedImageIndex = 5
+                                    .ImageIndex = ImageType.View
+                                    .SelectedImageIndex = ImageType.View
 
 
                                 Case "functions"
-                                    .ImageIndex = 8
-                                    .SelectedImageIndex = 8
+                                    .ImageIndex = ImageType.UserFunction
+                                    .SelectedImageIndex = ImageType.UserFunction
 
                                 Case Else
                                     .ImageIndex = 0

@@ -7,7 +7,7 @@ Public Enum ColumnType
 End Enum
 
 ''' <summary>
-''' Indexes into the tree's image list; TreeClass uses these numbers as literals.
+''' Indexes into the tree's image list, as TreeClass gives them to its nodes.
 ''' </summary>
 Public Enum ImageType
 	Unknown0 = 0
