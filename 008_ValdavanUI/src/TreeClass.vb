@@ -45,12 +45,12 @@ Public Class TreeClass
             Catch ex As Threading.ThreadAbortException
                 Exit Sub
             Catch ex As Exception
-                MessageBox.Show(ex.Message.ToString, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 RaiseEvent ShowComplete(-1)
                 Exit Sub
             End Try
 
-            Dim tn2 As TreeNode
+            Dim loginsNode As TreeNode
             Dim row As DataRow
             Try
                 'Iterate through all of the Databases to show their child objects
@@ -94,11 +94,11 @@ Public Class TreeClass
                     Next
                     ' Logins is a single top-level node added after all databases, with no
                     ' children loaded here.
-                    tn2 = New TreeNode("Logins")
-                    tn2.Tag = "Logins"
-                    tn2.ImageIndex = ImageType.Login
-                    tn2.SelectedImageIndex = ImageType.Login
-                    RaiseEvent AddNode(Nothing, Nothing, tn2)
+                    loginsNode = New TreeNode("Logins")
+                    loginsNode.Tag = "Logins"
+                    loginsNode.ImageIndex = ImageType.Login
+                    loginsNode.SelectedImageIndex = ImageType.Login
+                    RaiseEvent AddNode(Nothing, Nothing, loginsNode)
 
                 End With
 
