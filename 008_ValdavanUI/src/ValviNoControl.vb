@@ -192,7 +192,7 @@ Partial Public Class ValviNoControl
                 AddHandler t.ShowComplete, AddressOf ShowComplete
 
                 ' Here is where things start to get tricky.  By calling
-                ' what_this_thread.Start() we execute the Thread object which
+                ' _thread.Start() we execute the Thread object which
                 ' in effect runs the method we specified in the constructor of
                 ' the Thread.
                 ' The reason we took this approach is that since we need to call
@@ -208,7 +208,7 @@ Partial Public Class ValviNoControl
                 _thread.Start()
 
             Catch ex As Exception
-                MessageBox.Show(ex.Message.ToString(), Application.ProductName)
+                MessageBox.Show(ex.Message, Application.ProductName)
             End Try
         Catch
         End Try
@@ -230,7 +230,7 @@ Partial Public Class ValviNoControl
             ' a control, in this case the TreeView, will throw an exception
             ' saying that the specific control is bound to a different thread 
             ' and that it should be invoked with the BeginInvoke method.
-            Dim yui As UpdateUI = New UpdateUI(AddressOf AddTreeItem)
+            Dim addItem As UpdateUI = New UpdateUI(AddressOf AddTreeItem)
             Dim args As Object() = _
                             New Object() {nCurrent, _
                                            nParent, _
@@ -244,7 +244,7 @@ Partial Public Class ValviNoControl
                 ' Invoke from the UI thread it would bomb saying the same thing but
                 ' reversed.  (ie it is bound to the main UI thread and should be
                 ' invokeorized or beginInvoke'ified)
-                BeginInvoke(yui, args)
+                BeginInvoke(addItem, args)
             Else
                 ' Control is on the same thread so we may simply call
                 ' the method to update the treeview.
@@ -278,7 +278,7 @@ Partial Public Class ValviNoControl
                     nParent.Nodes.Add(nChild)
                 End If
             Catch ex As Exception
-                MessageBox.Show(ex.Message.ToString(), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End Try
         Catch
         End Try
@@ -369,7 +369,7 @@ Partial Public Class ValviNoControl
                                        ByVal e As System.Windows.Forms.TreeViewEventArgs) _
                                            Handles TreeView1.AfterSelect
         Try
-            If handled = True Then
+            If handled Then
                 Exit Sub
             End If
 
@@ -419,7 +419,7 @@ Partial Public Class ValviNoControl
     ''' </summary>
     Private Function GetCurrentDatabase(ByVal node As TreeNode) As String
         Try
-            While IsNothing(node.Parent) = False
+            While Not IsNothing(node.Parent)
                 node = node.Parent
             End While
             Return node.Text
@@ -452,7 +452,7 @@ Partial Public Class ValviNoControl
     Public Sub OnDataTableChanged(ByVal o As Object, _
                                    ByVal e As DataRowChangeEventArgs)
         Try
-            If DataGrid1.ReadOnly = False Then
+            If Not DataGrid1.ReadOnly Then
                 Changed = True
             End If
         Catch
@@ -638,9 +638,9 @@ Partial Public Class ValviNoControl
 
     End Function
 
-    Private Sub EnableDisable(ByVal b As Boolean)
+    Private Sub EnableDisable(ByVal enable As Boolean)
         Try
-            Connected = b
+            Connected = enable
         Catch
         End Try
     End Sub
@@ -968,10 +968,10 @@ Partial Public Class ValviNoControl
     ''' <summary>
     ''' This fires every 500 ms and applies a saved path once, then clears it.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As System.Object, _
+    Private Sub tmrUpdateTreeSelection_Tick(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) Handles tmrUpdateTreeSelection.Tick
         Try
-            If IsNothing(path) = False Then
+            If Not IsNothing(path) Then
                 SelectNode(path)
                 path = Nothing
             End If
@@ -1099,7 +1099,7 @@ Partial Public Class ValviNoControl
         Try
             Dim sDB As String
             Dim n As TreeNode = TreeView1.SelectedNode
-            If n Is Nothing = True Then
+            If n Is Nothing Then
                 Exit Sub
             End If
 
@@ -1256,7 +1256,7 @@ Partial Public Class ValviNoControl
     End Function
 
 
-    Private Sub mnuViewPerm_Click(ByVal sender As System.Object, _
+    Private Sub mnuAlterPerm_Click(ByVal sender As System.Object, _
                                    ByVal e As System.EventArgs) Handles mnuAlterPerm.Click
         Try
             Dim n As TreeNode = TreeView1.SelectedNode
