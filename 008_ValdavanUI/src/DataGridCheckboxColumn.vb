@@ -12,8 +12,8 @@ Imports System.Security
 ''' </summary>
 Public Class DataGridCheckboxColumn : Inherits DataGridColumnStyle
 
-    Private Const widt As Integer = 30
-    Private Const heig As Integer = 20
+    Private Const CellWidth As Integer = 30
+    Private Const CellHeight As Integer = 20
     Private Shared NullImage As Image
     Private Shared SelImage As Image
     Private Shared NotSelImage As Image
@@ -86,7 +86,7 @@ Public Class DataGridCheckboxColumn : Inherits DataGridColumnStyle
     ''' </summary>
     Protected Overrides Function GetMinimumHeight() As Integer
         Try
-            Return heig
+            Return CellHeight
         Catch
         End Try
     End Function
@@ -95,7 +95,7 @@ Public Class DataGridCheckboxColumn : Inherits DataGridColumnStyle
        ByVal g As Graphics, _
        ByVal value As Object) As Integer
         Try
-            Return heig
+            Return CellHeight
         Catch
         End Try
     End Function
@@ -105,8 +105,7 @@ Public Class DataGridCheckboxColumn : Inherits DataGridColumnStyle
        ByVal value As Object) As Size
 
         Try
-            Dim s As New Size(widt, heig)
-            Return s
+            Return New Size(CellWidth, CellHeight)
         Catch
         End Try
     End Function
