@@ -30,9 +30,9 @@ Public Class DataGridBinaryColumn : Inherits DataGridTextBoxColumn
             End If
 
             Dim sb As New StringBuilder()
-            Dim ac As Integer
-            For ac = 0 To a.Length - 1
-                sb.AppendFormat("{0:X2} ", a(ac))
+            Dim i As Integer
+            For i = 0 To a.Length - 1
+                sb.AppendFormat("{0:X2} ", a(i))
             Next
             ' Removes the space left after the last pair.
             If sb.Length() > 0 Then sb.Remove(sb.Length() - 1, 1)
@@ -61,9 +61,9 @@ Public Class DataGridBinaryColumn : Inherits DataGridTextBoxColumn
                 value.ToString.Trim.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
 
             Dim vData(data.Length - 1) As Byte
-            Dim ac As Integer
-            For ac = 0 To data.Length - 1
-                vData(ac) = Convert.ToByte(data(ac), 16)
+            Dim i As Integer
+            For i = 0 To data.Length - 1
+                vData(i) = Convert.ToByte(data(i), 16)
             Next
 
             MyBase.SetColumnValueAtRow(source, rowNum, vData)
