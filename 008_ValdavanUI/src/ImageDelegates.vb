@@ -3,4 +3,4 @@ Friend Delegate Sub LoadImageDelegate()
 ''' <summary>
 ''' Callback for image loading progress, given as a percentage.
 ''' </summary>
-Friend Delegate Sub ShowLoadImageProgressDelagate(ByVal percentage As Integer)
+Friend Delegate Sub ShowLoadImageProgressDelegate(ByVal percentage As Integer)
