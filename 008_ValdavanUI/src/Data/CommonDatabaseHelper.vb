@@ -50,41 +50,33 @@ Namespace Data
         ' Runs a script of a particular database and returns  a dataset
         Public Overridable Function GetQuery(ByVal QryString As String) As System.Data.DataSet Implements IDatabaseHelper.GetQuery
             Dim Command As System.Data.OleDb.OleDbCommand
-            Try
-                'Set up SQL command to retrieve data
-                'Pass string and connection to SQL command object
-                Command = New System.Data.OleDb.OleDbCommand(QryString, Me.Conn.Cn)
-                Command.CommandType = CommandType.Text
-                ' When the command fails, the error reaches the caller.
-                Return ReturnDataSet(Command)
-            Catch
-                Throw
-            End Try
+            'Set up SQL command to retrieve data
+            'Pass string and connection to SQL command object
+            Command = New System.Data.OleDb.OleDbCommand(QryString, Me.Conn.Cn)
+            Command.CommandType = CommandType.Text
+            ' When the command fails, the error reaches the caller.
+            Return ReturnDataSet(Command)
         End Function
 
         ' Runs a query of a particular database and returns  a dataset
         Protected Function ReturnDataSet(ByVal Command As System.Data.OleDb.OleDbCommand) As System.Data.DataSet
-            Try
-                'Pass Command object to a data adapter
+            'Pass Command object to a data adapter
 
-                adp = New System.Data.OleDb.OleDbDataAdapter(Command)
-                'Use the SQL Command Builder object to create an
-                'optimized sql to update a database table
-                Dim builder As _
-                   New System.Data.OleDb.OleDbCommandBuilder(adp)
-                ' Bracket quoting lets the generated update commands handle names with spaces or
-                ' reserved words.
-                builder.QuotePrefix = "["
-                builder.QuoteSuffix = "]"
-                Dim ds As New System.Data.DataSet("TableData")
-                ' Regenerates the update commands from the adapter's current select command before
-                ' filling.
-                builder.RefreshSchema()
-                adp.Fill(ds)
-                Return ds
-            Catch
-                Throw
-            End Try
+            adp = New System.Data.OleDb.OleDbDataAdapter(Command)
+            'Use the SQL Command Builder object to create an
+            'optimized sql to update a database table
+            Dim builder As _
+               New System.Data.OleDb.OleDbCommandBuilder(adp)
+            ' Bracket quoting lets the generated update commands handle names with spaces or
+            ' reserved words.
+            builder.QuotePrefix = "["
+            builder.QuoteSuffix = "]"
+            Dim ds As New System.Data.DataSet("TableData")
+            ' Regenerates the update commands from the adapter's current select command before
+            ' filling.
+            builder.RefreshSchema()
+            adp.Fill(ds)
+            Return ds
         End Function
         ' Runs a command of a particular database and returns the number of affected rows
 
@@ -123,7 +115,7 @@ Namespace Data
         End Function
         Public Overridable Function GetTableData(ByVal Database As String, ByVal TableName As String) As System.Data.DataSet Implements IDatabaseHelper.GetTableData
             Try
-                Dim CX As System.Data.OleDb.OleDbCommand
+                Dim cmd As System.Data.OleDb.OleDbCommand
                 Try
                     ' An empty table name returns Nothing without touching the connection.
                     If Not TableName.Length > 0 Then
@@ -134,10 +126,10 @@ Namespace Data
                     Conn.CurrentDB = Database
                     ' A closing bracket is doubled so the name stays one identifier, for example
                     ' a]b becomes [a]]b].
-                    CX = New System.Data.OleDb.OleDbCommand("Select * from [" & TableName.Replace("]", "]]") & "]", Conn.Cn)
-                    Return ReturnDataSet(CX)
+                    cmd = New System.Data.OleDb.OleDbCommand("Select * from [" & TableName.Replace("]", "]]") & "]", Conn.Cn)
+                    Return ReturnDataSet(cmd)
                 Catch ex As Exception
-                    MessageBox.Show(ex.Message.ToString, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(ex.Message, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Try
             Catch
             End Try
