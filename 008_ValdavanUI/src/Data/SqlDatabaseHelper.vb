@@ -16,19 +16,15 @@ Namespace Data
         End Sub
 
         Public Overrides Function GetDatabases() As DataSet
+            ' CurrentDB is restored in Finally so later calls keep the caller's database even
+            ' when the query fails. Any exception reaches the caller.
+            Dim sSaveDB As String = Conn.CurrentDB
+            Conn.CurrentDB = "master"
             Try
-                ' CurrentDB is restored in Finally so later calls keep the caller's database even
-                ' when the query fails. Any exception reaches the caller.
-                Dim sSaveDB As String = Conn.CurrentDB
-                Conn.CurrentDB = "master"
-                Try
-                    Dim cmd As New OleDbCommand("Select name from sysdatabases order by name", Conn.Cn)
-                    Return ReturnDataSet(cmd)
-                Finally
-                    Conn.CurrentDB = sSaveDB
-                End Try
-            Catch ex As Exception
-                Throw
+                Dim cmd As New OleDbCommand("Select name from sysdatabases order by name", Conn.Cn)
+                Return ReturnDataSet(cmd)
+            Finally
+                Conn.CurrentDB = sSaveDB
             End Try
         End Function
         ''' <summary>
@@ -238,27 +234,23 @@ Namespace Data
 
 
         Public Overrides Function GetLogins() As DataSet
-            Try
-                Dim cmd As New OleDbCommand("sp_helplogins", Conn.Cn)
-                cmd.CommandType = CommandType.StoredProcedure
+            Dim cmd As New OleDbCommand("sp_helplogins", Conn.Cn)
+            cmd.CommandType = CommandType.StoredProcedure
 
 
-                ' Only the first result set is used. Column 0 becomes LoginName and column 2
-                ' becomes DefaultDB. CurrentDB is not changed here.
-                Dim ds As DataSet = ReturnDataSet(cmd)
+            ' Only the first result set is used. Column 0 becomes LoginName and column 2
+            ' becomes DefaultDB. CurrentDB is not changed here.
+            Dim ds As DataSet = ReturnDataSet(cmd)
 
-                Dim newds As New DataSet
-                Dim dt As DataTable = newds.Tables.Add("Logins")
-                dt.Columns.Add("LoginName")
-                dt.Columns.Add("DefaultDB")
-                For Each dr As DataRow In ds.Tables(0).Rows
-                    dt.Rows.Add(New Object() {dr(0), dr(2)})
-                Next
+            Dim newds As New DataSet
+            Dim dt As DataTable = newds.Tables.Add("Logins")
+            dt.Columns.Add("LoginName")
+            dt.Columns.Add("DefaultDB")
+            For Each dr As DataRow In ds.Tables(0).Rows
+                dt.Rows.Add(New Object() {dr(0), dr(2)})
+            Next
 
-                Return newds
-            Catch ex As Exception
-                Throw
-            End Try
+            Return newds
         End Function
 
         Public Overrides Sub AddLogin(ByVal Name As String, ByVal Type As LoginType, ByVal Access As GrantAccess, ByVal Password As String, ByVal DefaultDB As String)
