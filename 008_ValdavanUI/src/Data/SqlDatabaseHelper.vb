@@ -39,7 +39,7 @@ Namespace Data
                     Return ReturnDataSet(cmd)
 
                 Catch ex As Exception
-                    MessageBox.Show(ex.Message.ToString, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Try
             Catch ex As Exception
             End Try
@@ -115,7 +115,7 @@ Namespace Data
                     Return ds
 
                 Catch ex As Exception
-                    MessageBox.Show(ex.Message.ToString, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Try
             Catch ex As Exception
             End Try
@@ -143,7 +143,7 @@ Namespace Data
                     Return ds
 
                 Catch ex As Exception
-                    MessageBox.Show(ex.Message.ToString, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Try
             Catch ex As Exception
             End Try
@@ -165,13 +165,11 @@ Namespace Data
                     Dim ds As DataSet = ReturnDataSet(cmd)
                     'Loop through results to get output
                     Dim st As String
-                    Dim temp As String
 
                     ' sp_helptext returns the source as several rows, which are joined in order.
                     ' With no rows, st stays Nothing.
                     For Each r As DataRow In ds.Tables(0).Rows
-                        temp = r(0).ToString()
-                        st += temp
+                        st += r(0).ToString()
                     Next
                     Return st
                 End If
@@ -201,7 +199,7 @@ Namespace Data
                         .Append(" and sysobjects.name = ?")
                     End With
                     cmd = New OleDbCommand(str.ToString(), Conn.Cn)
-                    cmd.Parameters.AddWithValue("@name", TableName.ToString())
+                    cmd.Parameters.AddWithValue("@name", TableName)
 
                     Dim ds As DataSet = ReturnDataSet(cmd)
 
@@ -226,7 +224,7 @@ Namespace Data
                         Return ReturnDataSet(cmd)
                     End If
                 Catch ex As Exception
-                    MessageBox.Show(ex.Message.ToString, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Try
             Catch ex As Exception
             End Try
@@ -375,7 +373,7 @@ Namespace Data
                 Dim sTemp As String
                 Dim ds As New DataSet
                 Dim dt As DataTable = ds.Tables.Add("Permissions")
-                dt.Columns.Add("Users/Database Roles/Public", System.Type.GetType("System.String"))
+                dt.Columns.Add("Users/Database Roles/Public", GetType(String))
                 dt.Columns.Add("SELECT", GetType(Integer))
                 dt.Columns.Add("INSERT", GetType(Integer))
                 dt.Columns.Add("UPDATE", GetType(Integer))
@@ -566,7 +564,6 @@ Namespace Data
                     Dim items As String
                     Dim columns() As String
 
-                    Dim items1 As String
                     While (dr.Read())
                         ' This is a case-sensitive match on the constraint type text.
                         If (dr.GetString(1).IndexOf("primary key") <> -1) Then
@@ -578,8 +575,7 @@ Namespace Data
                             columns = items.Split(","c)
 
                             If (columns.Length > 0) Then
-                                items1 = columns(0)
-                                Return (items1.Trim(" "c))
+                                Return columns(0).Trim(" "c)
                             Else
                                 Exit While
                             End If
