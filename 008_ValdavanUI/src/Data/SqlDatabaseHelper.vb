@@ -307,7 +307,7 @@ Namespace Data
                 cmd.CommandType = CommandType.StoredProcedure
                 cmd.Parameters.Add("@loginame", Name)
                 dr = cmd.ExecuteReader
-                Dim dbNameTemp As String = ""
+                Dim previousDbName As String = ""
                 Try
                     ' The second result set of sp_helplogins lists databases for the login.
                     ' Repeats are dropped only when they match the previous row
@@ -315,8 +315,8 @@ Namespace Data
                     If dr.NextResult() Then
                         While dr.Read()
                             dbName = CStr(dr!DBName)
-                            If String.Compare(dbName, dbNameTemp, True) <> 0 Then
-                                dbNameTemp = dbName
+                            If String.Compare(dbName, previousDbName, True) <> 0 Then
+                                previousDbName = dbName
                                 arDBName.Add(dbName)
                             End If
                         End While
@@ -418,7 +418,7 @@ Namespace Data
                         Dim sCrud As String
                         Dim iAction As ActionType
                         Dim Access As GrantAccess
-                        Dim objTmp As String
+                        Dim previousUserName As String
                         Dim iRow As Integer = -1
                         Dim drNew As DataRow
                         While dr.Read()
@@ -453,8 +453,8 @@ Namespace Data
                             ' row, so this relies on sp_helprotect returning each grantee's rows
                             ' together. Without AllUsers, a grantee that shows up in two separate
                             ' runs gets two rows.
-                            If objTmp <> sUserName Then
-                                objTmp = sUserName
+                            If previousUserName <> sUserName Then
+                                previousUserName = sUserName
                                 If AllUsers Then
                                     ' arUsers and dt rows are added in step, so an index into
                                     ' arUsers is also a row index. A grantee missing from
