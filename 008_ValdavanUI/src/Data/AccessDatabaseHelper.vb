@@ -51,13 +51,13 @@ Public Class AccessDatabaseHelper
     End Function
 
     Overrides Function GetObjectText(ByVal Database As String, ByVal ObjectName As String) As System.String
-        Dim tabl As System.Data.DataTable
+        Dim views As System.Data.DataTable
         Try
             ' The restriction slots are catalog, schema and view name, so only the view called
             ' ObjectName matches. If no view matches, the result is "".
-            tabl = Conn.Cn.GetOleDbSchemaTable(OleDbSchemaGuid.Views, New Object() {Nothing, Nothing, ObjectName})
-            If tabl.Rows.Count > 0 Then
-                GetObjectText = tabl.Rows(0)("VIEW_DEFINITION").ToString
+            views = Conn.Cn.GetOleDbSchemaTable(OleDbSchemaGuid.Views, New Object() {Nothing, Nothing, ObjectName})
+            If views.Rows.Count > 0 Then
+                GetObjectText = views.Rows(0)("VIEW_DEFINITION").ToString
             Else
                 GetObjectText = ""
             End If
@@ -69,7 +69,7 @@ Public Class AccessDatabaseHelper
         Dim tables As DataSet
         Dim sourceTable As DataTable
         Dim values As Object()
-        Dim ds As DataTable
+        Dim dt As DataTable
         Dim dr As DataRow
         Dim newdr As DataRow
         Try
@@ -78,12 +78,12 @@ Public Class AccessDatabaseHelper
             values = New Object() {Nothing, Nothing, Nothing, "Table"}
             sourceTable = Conn.Cn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, values)
             tables = EmptyDataset()
-            ds = tables.Tables(0)
+            dt = tables.Tables(0)
             For Each dr In sourceTable.Rows
-                newdr = ds.NewRow
+                newdr = dt.NewRow
                 ' Column 2 of the OLE DB Tables schema is TABLE_NAME.
                 newdr(0) = dr(2)
-                ds.Rows.Add(newdr)
+                dt.Rows.Add(newdr)
             Next
             GetTables = tables
         Catch
@@ -111,7 +111,7 @@ Public Class AccessDatabaseHelper
         Dim tables As DataSet
         Dim sourceTable As DataTable
         Dim values As Object()
-        Dim ds As DataTable
+        Dim dt As DataTable
         Dim dr As DataRow
         Dim newdr As DataRow
         Try
@@ -119,11 +119,11 @@ Public Class AccessDatabaseHelper
             values = New Object() {Nothing, Nothing, Nothing, "View"}
             sourceTable = Conn.Cn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, values)
             tables = EmptyDataset()
-            ds = tables.Tables(0)
+            dt = tables.Tables(0)
             For Each dr In sourceTable.Rows
-                newdr = ds.NewRow
+                newdr = dt.NewRow
                 newdr(0) = dr(2)
-                ds.Rows.Add(newdr)
+                dt.Rows.Add(newdr)
             Next
             GetViews = tables
         Catch
