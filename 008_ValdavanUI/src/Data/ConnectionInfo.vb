@@ -139,7 +139,7 @@ Public Class ConnectionInfo
     Public Property UID() As String
         Get
             Try
-                If _integratedSecurity = False Then
+                If Not _integratedSecurity Then
                     Return _uid
 
                 Else
@@ -162,7 +162,7 @@ Public Class ConnectionInfo
     Public Property Password() As String
         Get
             Try
-                If _integratedSecurity = False Then
+                If Not _integratedSecurity Then
                     Return _password
 
                 Else
@@ -206,23 +206,23 @@ Public Class ConnectionInfo
                 _currentdb = Value
                 If Not IsNothing(Value) Then
                     If Value.Length > 0 Then
-                        Dim tmpDB As String = Value
-                        If tmpDB(0) <> "[" Then
-                            tmpDB = "[" + tmpDB + "]"
+                        Dim bracketedName As String = Value
+                        If bracketedName(0) <> "[" Then
+                            bracketedName = "[" + bracketedName + "]"
 
                         End If
 
                         If Not IsNothing(_Cn) Then
-                            If String.Compare(_Cn.Database, tmpDB, True) <> 0 Then
-                                _Cn.ChangeDatabase(tmpDB)
+                            If String.Compare(_Cn.Database, bracketedName, True) <> 0 Then
+                                _Cn.ChangeDatabase(bracketedName)
 
                             End If
 
                         End If
 
                         If Not IsNothing(_SqlCn) Then
-                            If String.Compare(_SqlCn.Database, tmpDB, True) <> 0 Then
-                                _SqlCn.ChangeDatabase(tmpDB)
+                            If String.Compare(_SqlCn.Database, bracketedName, True) <> 0 Then
+                                _SqlCn.ChangeDatabase(bracketedName)
 
                             End If
                         End If
