@@ -82,11 +82,11 @@ Public Class ConnectForm
     End Sub 'cmbSource_SelectedIndexChanged
 
     Private Sub chkIntegratedSecurity_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkIntegratedSecurity.CheckedChanged
-        Dim b As Boolean
+        Dim integrated As Boolean
         Try
-            b = chkIntegratedSecurity.Checked
-            UID.Enabled = Not b
-            Password.Enabled = Not b
+            integrated = chkIntegratedSecurity.Checked
+            UID.Enabled = Not integrated
+            Password.Enabled = Not integrated
         Catch
         End Try
     End Sub
