@@ -54,7 +54,7 @@ Public Class DropLoginForm
     Private Sub DropLoginForm_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
         Try
             e.Cancel = False
-            If ShouldClose = False Then e.Cancel = True
+            If Not ShouldClose Then e.Cancel = True
             ' Reset so that the next close, such as Cancel, is not blocked.
             ShouldClose = True
         Catch
