@@ -10,13 +10,13 @@ Partial Public Class ValviNoControl
 
             If disposing Then
 
-                Dim _t As Thread = _thread
-                If Not _t Is Nothing Then
-                    If (_t.ThreadState And Threading.ThreadState.Suspended) <> 0 Then
-                        _t.Resume()
+                Dim loader As Thread = _thread
+                If Not loader Is Nothing Then
+                    If (loader.ThreadState And Threading.ThreadState.Suspended) <> 0 Then
+                        loader.Resume()
                     End If
 
-                    _t.Abort()
+                    loader.Abort()
                 End If
 
                 If Not components Is Nothing Then

@@ -486,14 +486,14 @@ Partial Public Class ValviNoControl
                 End If
 
                 ' Grad a local copy of the DataTable.
-                Dim _dt As DataTable = _ds.Tables(0)
+                Dim dt As DataTable = _ds.Tables(0)
 
                 Changed = False
 
                 ' Bind to our event firing methods for when a change occurs to the
                 ' datasource.
-                AddHandler _dt.RowChanged, AddressOf OnDataTableChanged
-                AddHandler _dt.RowDeleted, AddressOf OnDataTableChanged
+                AddHandler dt.RowChanged, AddressOf OnDataTableChanged
+                AddHandler dt.RowDeleted, AddressOf OnDataTableChanged
 
                 ' Start to build the schema information next.
                 lvSchema.View = View.Details
